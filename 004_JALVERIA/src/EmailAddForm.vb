@@ -1,0 +1,79 @@
+Imports COA.Globalization
+
+Public Class EmailAddForm
+
+    Public mapping As EmailMapping
+    Public myArchive As DbArchive
+    Public mf As EmailEditorMainForm
+
+    Private Sub EmailAddForm_Shown_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+        UIFactory.Instance.AddForm(Me)
+        Dim i As Integer
+        Dim item As Infragistics.Win.ValueListItem
+        Dim mapping As String
+
+        For i = 0 To (myArchive.tableCount - 1)
+            If myArchive.tables(i).name(0) <> "_" AndAlso _
+                 (myArchive.tables(i).flags And 2UL) = 0 Then
+                SrcTableCombo.Items.Add(myArchive.tables(i).name)
+            End If
+        Next
+        ' Setting the index raises ValueChanged, which fills the field list and sets
+        ' mapping.TableName, so mapping must already be assigned by the caller.
+        SrcTableCombo.SelectedIndex = 0
+
+        For Each mapping In EmailEditorMainForm.DefinedMappings
+            item = EmailCombo.Items.Add(mapping)
+            ' Only the display text is translated. The item value stays the raw mapping name.
+            item.DisplayText = COA.Globalization.MessageFactory.GetString("PLUGIN_EMAIL_" & mapping)
+            EmailCombo.SelectedIndex = 0
+        Next
+    End Sub
+
+    Private Sub UltraComboEditor1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SrcTableCombo.ValueChanged
+        Dim i As Integer
+        Dim table As rowFormatStruct
+        mapping.TableName = SrcTableCombo.Text
+
+        table = myArchive.FindTable(SrcTableCombo.Text)
+        ' Cleared before the lookup check so that an unmatched typed name leaves no fields from
+        ' the previous table.
+        DestFieldCombo.Items.Clear()
+        If table Is Nothing Then Exit Sub
+        For i = 0 To table.columnCount - 1
+            ' Fields that already have a mapping for this table are not offered again.
+            If ((table.columns(i).flags And 2UL) = 0 AndAlso _
+                table.columns(i).fieldType <> 12 AndAlso _
+                Not EmailEditorMainForm.MappingExists(SrcTableCombo.Text, table.columns(i).name)) Then
+                DestFieldCombo.Items.Add(table.columns(i).name)
+            End If
+        Next
+        DestFieldCombo.SelectedIndex = 0
+    End Sub
+
+    Private Sub DestFieldCombo_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DestFieldCombo.ValueChanged
+        mapping.FieldName = DestFieldCombo.Text
+    End Sub
+
+
+    Private Sub CancelUltraButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelUltraButton.Click
+        DialogResult = DialogResult.Cancel
+        Close()
+    End Sub
+
+    Private Sub EmailCombo_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmailCombo.ValueChanged
+        ' Relies on EmailCombo items being added in DefinedMappings order, so the selected index
+        ' picks the matching name.
+        mapping.EmailField = EmailEditorMainForm.DefinedMappings(EmailCombo.SelectedIndex)
+    End Sub
+
+    Private Sub OkUltraButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkUltraButton.Click
+        DialogResult = DialogResult.OK
+        Close()
+    End Sub
+
+
+    Private Sub EmailAddForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+    End Sub
+End Class
