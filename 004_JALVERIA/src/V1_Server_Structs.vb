@@ -111,6 +111,11 @@ End Enum
 ''' block and keep them below the next block's start value.
 ''' </summary>
 Public Enum DBA_ID As Integer
+    DbCS_CONNECT = 1
+    DbCS_LOGON = 1001
+    DbCS_LOGOFF
+    DbCS_SID_LOGON
+
     DbCS_A_TAGS_NUM_DOCUMENT_TYPES = 3000
     DbCS_A_TAGS_GET_DOCUMENT_N
     DbCS_A_TAGS_CREATE_SEARCH
