@@ -211,8 +211,10 @@ namespace Infragistics.Win.UltraWinToolbars
             menu.Show(Cursor.Position);
         }
 
+        // Mono's PerformClick fires on disabled or hidden items too; a user could not click those.
         void Click(ToolBase root)
         {
+            if (!root.SharedProps.Enabled || !root.SharedProps.Visible) return;
             var state = root as StateButtonTool;
             if (state != null) state.Checked = !state.Checked;
             if (ToolClick != null) ToolClick(this, new ToolClickEventArgs(root));
@@ -229,8 +231,10 @@ namespace Infragistics.Win.UltraWinToolbars
                 foreach (var c in a.Controls.OfType<ToolStrip>().ToList()) { a.Controls.Remove(c); c.Dispose(); }
             var bars = Toolbars.Where(b => b.Visible).OrderBy(b => b.DockedRow).ThenBy(b => b.DockedColumn).ToList();
             if (bars.Count == 0) return;
-            if (!Areas.Any(a => a.DockedPosition == DockedPosition.Top) && container != null)
+            var topArea = Areas.FirstOrDefault(a => a.DockedPosition == DockedPosition.Top);
+            if (topArea == null)
             {
+                if (container == null) return;
                 var top = new UltraToolbarsDockArea { DockedPosition = DockedPosition.Top };
                 container.Controls.Add(top);
                 top.ToolbarsManager = this;
@@ -239,7 +243,7 @@ namespace Infragistics.Win.UltraWinToolbars
             foreach (var bar in Enumerable.Reverse(bars))
             {
                 var pos = bar.DockedPosition == DockedPosition.Floating ? DockedPosition.Top : bar.DockedPosition;
-                var area = Areas.FirstOrDefault(a => a.DockedPosition == pos) ?? Areas.First(a => a.DockedPosition == DockedPosition.Top);
+                var area = Areas.FirstOrDefault(a => a.DockedPosition == pos) ?? topArea;
                 var vertical = area.DockedPosition == DockedPosition.Left || area.DockedPosition == DockedPosition.Right;
                 var strip = bar.IsMainMenuBar ? new MenuStrip() : new ToolStrip();
                 strip.Name = bar.Key;

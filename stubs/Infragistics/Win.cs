@@ -20,19 +20,17 @@ namespace Infragistics.Win
 
     public class FontData
     {
-        DefaultableBoolean italic;
-        internal Action Changed;
-        public DefaultableBoolean Italic { get { return italic; } set { italic = value; Changed?.Invoke(); } }
+        public DefaultableBoolean Italic { get; set; }
     }
 
-    // Only BackColor and FontData.Italic are read back by the controls; the rest is kept for the designer.
+    // BackColor (list items, grid cells) and FontData.Italic (grid headers) are read back; the rest is kept for the designer.
     public class Appearance
     {
         Color backColor;
-        FontData fontData;
+        readonly FontData fontData = new FontData();
         internal Action Changed;
         public Color BackColor { get { return backColor; } set { backColor = value; Changed?.Invoke(); } }
-        public FontData FontData { get { if (fontData == null) fontData = new FontData { Changed = () => Changed?.Invoke() }; return fontData; } }
+        public FontData FontData { get { return fontData; } }
         public Color BackColor2 { get; set; }
         public GradientAlignment BackGradientAlignment { get; set; }
         public GradientStyle BackGradientStyle { get; set; }
@@ -45,7 +43,6 @@ namespace Infragistics.Win
         public string TextHAlignAsString { get; set; }
         public string TextVAlignAsString { get; set; }
         public TextTrimming TextTrimming { get; set; }
-        internal bool Italic { get { return fontData != null && fontData.Italic == DefaultableBoolean.True; } }
     }
 
     public interface IValueList { }
@@ -83,12 +80,6 @@ namespace Infragistics.Win
     {
         readonly ValueListItemsCollection items = new ValueListItemsCollection();
         public ValueListItemsCollection ValueListItems { get { return items; } }
-        // The display text of a data value (the grid shows this in place of the value).
-        internal string TextOf(object value)
-        {
-            foreach (var i in items) if (Equals(i.DataValue, value) || Convert.ToString(i.DataValue) == Convert.ToString(value)) return i.DisplayText;
-            return Convert.ToString(value);
-        }
     }
 
     public class ValueListsCollection
