@@ -62,22 +62,26 @@ case "$1" in
     start_servers "$A" "$C"
     XUNIT=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
     rm -f "$OUT"/results*.xml
-    set +e
-    mono "$XUNIT" tests/*/$BIN/*.Tests.dll -parallel none -noshadow -xml "$OUT/results.xml"
-    code=$?
-    set -e
-    python3 - "$OUT/results.xml" "$code" <<'PY'
-import sys, xml.etree.ElementTree as ET
-try:
-    asm = ET.parse(sys.argv[1]).getroot().findall("assembly")
-except Exception:
-    asm = []
-p = sum(int(a.get("passed", 0)) for a in asm)
-f = sum(int(a.get("failed", 0)) + int(a.get("errors", 0) or 0) for a in asm)
-if not asm or sys.argv[2] not in ("0", "1"):
-    f = max(f, 1)
+    # Each test assembly of the solution in its own runner process, so a part's static state stays its own.
+    names=()
+    for proj in $(grep -o 'tests/[^"]*proj' JALVERIA.slnx); do
+      name=$(basename "${proj%.*}"); names+=("$name")
+      timeout 900 mono "$XUNIT" "$(dirname "$proj")/$BIN/$name.dll" -parallel none -noshadow -xml "$OUT/results-$name.xml" || true
+    done
+    python3 - "$OUT" "${names[@]}" <<'PY'
+import os, sys, xml.etree.ElementTree as ET
+p = f = 0
+for name in sys.argv[2:]:
+    xml = f"{sys.argv[1]}/results-{name}.xml"
+    if not os.path.exists(xml):
+        print(f"{name}: no results (the runner crashed or timed out)")
+        f += 1
+        continue
+    for a in ET.parse(xml).getroot().findall("assembly"):
+        p += int(a.get("passed", 0))
+        f += int(a.get("failed", 0)) + int(a.get("errors", 0) or 0)
 print(f"{p} passed, {f} failed")
-sys.exit(1 if f else 0)
+sys.exit(1 if f or not p else 0)
 PY
     ;;
   host)

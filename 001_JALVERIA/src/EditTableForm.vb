@@ -523,6 +523,9 @@ Public Class EditTableForm
                     If CBool(tRow.GetCellValue("System")) Then
                         .flags += 1
                     End If
+                    If CBool(tRow.GetCellValue("Use Min Max")) Then
+                        .flags += 8
+                    End If
                     ' Only the child-identifier column carries childPrefix; the prefix is cleared
                     ' on every other column.
                     If CBool(tRow.GetCellValue("ChildID")) Then

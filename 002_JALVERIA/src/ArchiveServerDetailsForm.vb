@@ -42,10 +42,10 @@ Public Class ArchiveServerDetailsForm
         ' back to the saved values.
         If CStr(Me.serverName) = "" Then
             Try
-                Me.serverName = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Contoso Data\DbConsole\Server", "Name", ""))
+                Me.serverName = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Name", ""))
                 ' A missing Port value gives "31417"; a non-numeric one makes CInt throw, and both
                 ' fields are reset.
-                Me.serverPort = CInt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Contoso Data\DbConsole\Server", "Port", "31417"))
+                Me.serverPort = CInt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Port", "31417"))
             Catch ex As Exception
                 Me.serverName = ""
                 Me.serverPort = 31417
@@ -118,8 +118,8 @@ Public Class ArchiveServerDetailsForm
         ' A known name and port overwrite whatever the selection put in the boxes.
         If CStr(Me.serverName) = "" Then
             Try
-                Me.serverName = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Contoso Data\DbConsole\Server", "Name", ""))
-                Me.serverPort = CInt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Contoso Data\DbConsole\Server", "Port", "31417"))
+                Me.serverName = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Name", ""))
+                Me.serverPort = CInt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Port", "31417"))
             Catch ex As Exception
                 Me.serverName = ""
                 Me.serverPort = 31417

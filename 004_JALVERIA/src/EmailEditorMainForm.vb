@@ -229,13 +229,11 @@ Public Class EmailEditorMainForm
 
             End If
 
-            Me.UltraListView1.MainColumn.Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbEmail\MainForm", "DescWidth", -1)
+            Me.UltraListView1.MainColumn.Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbEmail\MainForm", "TableNameWidth", -1)
 
-            Me.UltraListView1.SubItemColumns("Table Name").Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbEmail\MainForm", "SrcTableWidth", -1)
+            Me.UltraListView1.SubItemColumns("Field Name").Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbEmail\MainForm", "FieldNameWidth", -1)
 
-            Me.UltraListView1.SubItemColumns("Field Name").Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbEmail\MainForm", "SrcFieldWidth", -1)
-
-            Me.UltraListView1.SubItemColumns("Email Mapping").Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbEmail\MainForm", "DestTableWidth", -1)
+            Me.UltraListView1.SubItemColumns("Email Mapping").Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbEmail\MainForm", "EmailReferenceWidth", -1)
 
         Catch ex As Exception
 

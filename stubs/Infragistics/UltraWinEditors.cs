@@ -37,7 +37,7 @@ namespace Infragistics.Win.UltraWinEditors
         }
         public new ValueListItem SelectedItem
         {
-            get { return SelectedIndex < 0 ? null : items[SelectedIndex]; }
+            get { return SelectedIndex < 0 || SelectedIndex >= items.Count ? null : items[SelectedIndex]; }
             set { SelectedIndex = value == null ? -1 : items.IndexOf(value); }
         }
 

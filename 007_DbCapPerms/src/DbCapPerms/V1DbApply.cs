@@ -1,7 +1,6 @@
 using System.Collections.Generic;
 using System.Data.SqlClient;
 using COA;
-using DbLIF;
 using V1Registry;
 using System.Security.Cryptography.X509Certificates;
 

@@ -7,7 +7,6 @@ using System.Data;
 using System.Text;
 
 using DbLoginLib;
-using DbLIF;
 using DbCapCommon;
 
 using Infragistics.Win.UltraWinEditors;
@@ -438,7 +437,7 @@ namespace DbCapPerms
             var tempboolval = gvAccessLevel.DisplayLayout.Bands[0].Columns[1];
             tempboolval.Style = Infragistics.Win.UltraWinGrid.ColumnStyle.TriStateCheckBox;
             tempboolval.Editor.DataFilter = new CheckEditorStringDataFilter();
-            tempboolval.Style = ColumnStyle.TriStateCheckBox;
+            tempboolval.Style = Infragistics.Win.UltraWinGrid.ColumnStyle.TriStateCheckBox;
 
             // Derive each group row's tick from its children, so a partly granted group shows "?".
             ApplyGroupCheckState("DocumentAction");
@@ -519,10 +518,11 @@ namespace DbCapPerms
             // caller's object.
             SaveGenericProperties();
             SaveGridProperties(m_accesslevel);
-            // Hide instead of Close keeps the form alive, so the caller can read OKClicked and
-            // AccessLevel afterwards.
+            // Ending the modal loop through DialogResult hides the form without disposing it, so the
+            // caller can read OKClicked and AccessLevel afterwards (and, under Mono, the main form is
+            // enabled again, which Hide() does not do).
             m_okclicked = true;
-            Hide();
+            DialogResult = DialogResult.OK;
         }
 
         /// <summary>

@@ -106,6 +106,11 @@ namespace DbCapCommon
     [DataContractAttribute]
     public class AccessLevel
     {
+        /// <summary>
+        /// The values PermissionCatagory returns.
+        /// </summary>
+        public enum AccessLevelCategory { alcReadOnly = 0, alcFullControl = 1, alcCustom = 2 }
+
         private string m_name = "";
         private string m_description = "";
 

@@ -1,7 +1,6 @@
 using System.ServiceModel;
 using System.ServiceModel.Channels;
 using System.Xml.Serialization;
-using PGSchemaObjs;
 
 namespace DbCapCommon
 {

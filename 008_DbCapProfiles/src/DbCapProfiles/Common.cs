@@ -3,7 +3,6 @@ using System.Text;
 using System.Windows.Forms;
 using System.Data;
 using COA.Globalization;
-using DbLogin;
 using System.Collections.Generic;
 using DbCapCommon;
 

@@ -1,7 +1,5 @@
-using DbLogin;
 using System.Windows.Forms;
 using Infragistics.Win.UltraWinTree;
-using DbLIF;
 using DbCapRemote;
 using Infragistics.Win.UltraWinEditors;
 using Infragistics.Win.UltraWinGrid;

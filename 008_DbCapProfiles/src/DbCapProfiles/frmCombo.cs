@@ -65,8 +65,10 @@ namespace DbCapProfiles
                 m_selectedindex = ucbList.SelectedIndex;
             }
 
-            // Hidden rather than closed so the caller can still read SelectedIndex and Okclicked.
-            this.Hide();
+            // Ending the modal loop through DialogResult hides the form without disposing it, so the
+            // caller can still read SelectedIndex and Okclicked (and, under Mono, the owner is
+            // enabled again, which Hide() does not do).
+            this.DialogResult = DialogResult.OK;
         }
 
         private void btnCancel_Click(object sender, EventArgs e)

@@ -10,7 +10,6 @@ using Infragistics.Win.UltraWinGrid;
 using Infragistics.Win.Misc;
 
 using DbCapCommon;
-using DbLIF;
 
 
 namespace DbCapProfiles

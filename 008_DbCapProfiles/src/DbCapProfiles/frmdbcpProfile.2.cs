@@ -7,7 +7,6 @@ using COA;
 using COA.Globalization;
 using DbCapCommon;
 using DbLoginLib;
-using DbLIF;
 using Infragistics.Win;
 using Infragistics.Win.UltraWinTabControl;
 using Infragistics.Win.UltraWinGrid;
@@ -18,7 +17,6 @@ using Infragistics.Win.UltraWinListView;
 using Infragistics.Win.UltraWinMaskedEdit;
 using Infragistics.Win.UltraWinToolbars;
 using Infragistics.Win.UltraWinStatusBar;
-using SkinSoft.VisualStyler;
 
 using _Profile = DbCapCommon.Profile;
 
@@ -309,9 +307,9 @@ namespace DbCapProfiles
          // by index.
          BuildGVStatesColumns();
          RefreshGVStatesColumns();
-         // The name box can only be edited when copying, so editing an existing profile cannot
-         // rename it.
-         if (m_operationmode != Operation_Mode.Copy)
+         // The name box can only be edited when adding (Add and Copy open in Add mode), so
+         // editing an existing profile cannot rename it.
+         if (m_operationmode != Operation_Mode.Add)
          {
             utxtName.ReadOnly = true;
          }

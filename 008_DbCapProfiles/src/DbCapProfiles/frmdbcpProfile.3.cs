@@ -9,7 +9,6 @@ using Infragistics.Win;
 using Infragistics.Win.UltraWinGrid;
 using Infragistics.Win.UltraWinTabControl;
 using Infragistics.Win.UltraWinEditors;
-using DbLif;
 using COA.Globalization;
 using Infragistics.Win.Misc;
 using DbCapCommon;
@@ -81,9 +80,10 @@ namespace DbCapProfiles
 			SaveDeleteReasons();
 
 			m_okclicked = true;
-			// Hide rather than Close keeps the form and m_profile usable by the caller after the
-			// dialog returns.
-			this.Hide();
+			// Ending the modal loop through DialogResult keeps the form and m_profile usable by the
+			// caller after the dialog returns (and, under Mono, enables the owner again, which Hide()
+			// does not do).
+			this.DialogResult = DialogResult.OK;
 		}
 
 		/// <summary>
@@ -275,10 +275,10 @@ namespace DbCapProfiles
 			}
 
 
-			// In add or copy mode the name is fixed, and focus goes to the field tree instead.
-			if(m_operationmode != OPERATION_MODE.EDIT)
+			// When editing, the name is fixed and focus goes to the field tree; in add or copy mode
+			// focus goes to the name box.
+			if(m_operationmode != Operation_Mode.Add)
 			{
-				//New profile add or copy
 				utxtName.ReadOnly = true;
 				TrySetActiveControl(tvSubProps);
 			}
@@ -461,7 +461,7 @@ namespace DbCapProfiles
 		/// </summary>
 		private void SetValueCellValueList(int rowidx,int colidx,List<string> values)
 		{
-			gvSubProps.Rows[rowidx].Cells[colidx].Style = ColumnStyle.DropDownList;
+			gvSubProps.Rows[rowidx].Cells[colidx].Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DropDownList;
 			ValueList vl = new ValueList();
 			foreach(string strvalue in values)
 				vl.ValueListItems.Add(strvalue);
@@ -470,7 +470,7 @@ namespace DbCapProfiles
 
 		private void SetValueCellValueCombo(int rowidx,int colidx,List<string> values)
 		{
-			gvSubProps.Rows[rowidx].Cells[colidx].Style = ColumnStyle.DropDown;
+			gvSubProps.Rows[rowidx].Cells[colidx].Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DropDown;
 			ValueList vl = new ValueList();
 			foreach(string strvalue in values)
 				vl.ValueListItems.Add(strvalue);
@@ -479,7 +479,7 @@ namespace DbCapProfiles
 
 		private void SetValueCellCheckboxEditor(int rowidx,int colidx)
 		{
-			gvSubProps.Rows[rowidx].Cells[colidx].Style = ColumnStyle.CheckBox;
+			gvSubProps.Rows[rowidx].Cells[colidx].Style = Infragistics.Win.UltraWinGrid.ColumnStyle.CheckBox;
 		}
 
 		/// <summary>

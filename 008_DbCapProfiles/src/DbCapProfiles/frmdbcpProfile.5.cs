@@ -8,7 +8,6 @@ using System.IO.Compression;
 using System.Security.Cryptography;
 using System.ServiceModel;
 
-using DbCapServerCallback;
 using DbCapCommon;
 
 using Infragistics.Win;
@@ -27,57 +26,6 @@ namespace DbCapProfiles
 {
 	public partial class frmdbcpProfile : System.Windows.Forms.Form
 	{
-        const string m_nodelineheaderprefix = "LINEHEADER:";
-      
-
-        /// <summary>
-        /// Licensing enablement
-        /// </summary>
-        
-        private bool m_ocrlicensed;
-        public bool OCRLicensed
-        {
-            get { return m_ocrlicensed; }
-            set { m_ocrlicensed = value; }
-        }
-
-        // reserve profile data for duplicates 
-        public List<Profile> Reserved
-        {
-            get;
-            set;
-        }
-
-        public bool OKClicked
-        {
-            get;
-            set;
-        }
-
-        private Infragistics.Win.UltraWinGrid.UltraGrid gvStates;
-        private Infragistics.Win.UltraWinTree.UltraTree tvSubProps;
-        private Infragistics.Win.UltraWinGrid.UltraGrid gvSubProps;
-        
-
-        private Infragistics.Win.UltraWinListView.UltraListView lvOnHoldReasons;
-        private Infragistics.Win.UltraWinListView.UltraListView lvDeleteReasons;
-
-
-
-		private Profile m_profile;
-
-        private List<string> m_datatypesdisplay;
-        private List<int> m_datatypes;
-
-        private List<string> m_datalocationsdisplay;
-        private List<int> m_datalocations;
-
-        private List<string> m_field_validationdisplay;
-        private List<int> m_field_validation;
-
-        private bool m_fieldsdirty = false;
-
-        private bool m_lineheadersdirty = false;
 
         #region Event handler for leaving grid
         #region gvSubProps_BeforeExitEditMode
@@ -1008,21 +956,5 @@ namespace DbCapProfiles
             m_lineheadersdirty = true;
         }
         #endregion
-
-		#region Variables
-		List<string> m_candidateslistdisplay = null;
-        ReasonListSelected m_selectedreasonslist = ReasonListSelected.ON_HOLD_REASONS;
-
-        List<string> m_gvtagpropkeys = null;
-        List<string> m_gvlinehdrpropkeys = null;
-
-        /// <summary>
-        /// -1 until the allowed state range is set, so state checks must run only after both of
-        /// these have been assigned.
-        /// </summary>
-        int m_minimumstate = -1;
-        int m_maximumstate = -1;
-
-		#endregion
 	}
 }

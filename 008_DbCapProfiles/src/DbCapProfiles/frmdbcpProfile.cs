@@ -7,13 +7,9 @@ using System.Xml.Serialization;
 
 using Infragistics.Win.UltraWinListView;
 
-using Valridex.DbCap;
-using Valridex.DbCap.Lexicon.Common.Interfaces;
 
-using COA.Utility;
 
 using DbCapCommon;
-using DbCapCommon.Wsi;
 
 using System.ServiceModel;
 #endregion

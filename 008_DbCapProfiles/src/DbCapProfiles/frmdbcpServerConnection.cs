@@ -397,7 +397,8 @@ namespace DbCapProfiles
             m_serverport = utxtServerPort.Text;
             m_environmentname = ucbEnvironment.Text;
             m_okclicked = true;
-            this.Hide();
+            // DialogResult rather than Hide(): under Mono only the former enables the owner again.
+            this.DialogResult = DialogResult.OK;
         }
 
         /// <summary>

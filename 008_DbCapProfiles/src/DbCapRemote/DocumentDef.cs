@@ -2,9 +2,7 @@ using System;
 using System.Collections.Generic;
 using DbCapCommon;
 using Infragistics.Win;
-using Checksum;
 using System.Windows.Forms;
-using SkinSoft.VisualStyler;
 
 namespace DbCapRemote
 {

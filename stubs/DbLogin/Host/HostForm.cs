@@ -88,7 +88,8 @@ namespace DbLogin
         internal ButtonTool AddButton(string key, string caption, string toolTip, Bitmap image)
         {
             ButtonTool button = new ButtonTool(key);
-            button.SharedProps.Caption = caption;
+            // The plug-ins pass no caption; the key shows, since their art is blank placeholders.
+            button.SharedProps.Caption = caption == "" ? key : caption;
             button.SharedProps.ToolTipText = toolTip;
             button.SharedProps.AppearancesLarge.Appearance = new Infragistics.Win.Appearance { Image = image };
             m_manager.Tools.Add(button);
