@@ -66,7 +66,9 @@ case "$1" in
     names=()
     for proj in $(grep -o 'tests/[^"]*proj' JALVERIA.slnx); do
       name=$(basename "${proj%.*}"); names+=("$name")
-      timeout 900 mono "$XUNIT" "$(dirname "$proj")/$BIN/$name.dll" -parallel none -noshadow -xml "$OUT/results-$name.xml" || true
+      # Mono may hang unloading a test domain that ran WinForms; one with an App.config needs its own domain.
+      domain=-noappdomain; [ -f "$(dirname "$proj")/App.config" ] && domain=
+      timeout 900 mono "$XUNIT" "$(dirname "$proj")/$BIN/$name.dll" -parallel none -noshadow $domain -xml "$OUT/results-$name.xml" || true
     done
     python3 - "$OUT" "${names[@]}" <<'PY'
 import os, sys, xml.etree.ElementTree as ET
