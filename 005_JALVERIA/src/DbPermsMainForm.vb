@@ -725,9 +725,9 @@ Public Class DbPermsMainForm
     Private Sub DeleteAL()
         Dim alName As String
         For i As Integer = 0 To UltraGrid1.Selected.Columns.Count - 1
-            ' Index 0 is the table name and index 1 is the first access level; neither is deleted.
+            ' Index 0 is the table name, 1 and 2 are the two default access levels; none is deleted.
             ' Levels are deleted by header caption, so captions must equal descriptions.
-            If UltraGrid1.Selected.Columns(i).Column.Index > 1 Then
+            If UltraGrid1.Selected.Columns(i).Column.Index > 2 Then
                 alName = UltraGrid1.Selected.Columns(i).Column.Header.Caption
                 If MsgBox(String.Format(COA.Globalization.MessageFactory.GetString("DBPERM_CONFIRM_DELETE", "Delete access level - {0}"), alName), MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
                     myArchive.DeleteAccessLevel(alName)

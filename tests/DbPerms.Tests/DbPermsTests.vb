@@ -200,7 +200,7 @@ Public Class DbPermsTests
     End Sub
 
     <Fact>
-    Public Sub AddCopyDelete_Levels_RepeatedNamesRefused_TheAdministratorKept()
+    Public Sub AddCopyDelete_Levels_RepeatedNamesRefused_TheDefaultsKept()
         Dim name = Unique("Level "), copy = Unique("Copy "), source = MakeLevel(451)
         Dim f = Open()
         Dim refused As New List(Of String)
@@ -223,6 +223,11 @@ Public Class DbPermsTests
         Click(f, "ViewDefaultALMenu")
         SelectColumn(f, "Administrator - full access to everything")
         Assert.False(Tool(f, "DeleteButton").Enabled)
+        SelectColumn(f, "Guest - cannot do anything by default")
+        Using New Boxes()
+            Click(f, "DeleteButton")
+        End Using
+        Assert.Contains(Grid(f).DisplayLayout.Bands(0).Columns, Function(c) c.Key = "Guest - cannot do anything by default")
         Click(f, "SaveButton")
         Dim a As DbArchive = Nothing
         Assert.Equal(name, Level(name, a).description)
