@@ -8,7 +8,7 @@ set -e
 cd "$(dirname "$0")"
 ROOT=$PWD
 export MONO_IOMAP=all
-OUT=$ROOT/.out
+OUT=${RUN_OUT:-$ROOT/.out}
 BIN=bin/Debug/net48
 
 if [ -z "$DISPLAY" ] && [ -z "$RUN_SH_XVFB" ]; then
