@@ -37,7 +37,7 @@ namespace DbLogin
         public HostForm(string[] pluginPaths)
         {
             Text = "DbLogin";
-            ClientSize = new Size(520, 140);
+            ClientSize = new Size(960, 140);
             m_status.Dock = DockStyle.Fill;
             m_status.TextAlign = ContentAlignment.MiddleCenter;
             Controls.Add(m_status);
