@@ -448,9 +448,10 @@ namespace DbCapProfiles
         #region Event handlers, Controls
 
         /// <summary>
-        /// On success the form is only hidden, not closed, so the caller can read Field and
-        /// OKClicked afterwards. The m_field object is changed in place, including by failed
-        /// attempts.
+        /// On success the modal loop ends through DialogResult, which hides the form without
+        /// closing it (and, under Mono, enables the owner again, which Hide() does not do), so the
+        /// caller can read Field and OKClicked afterwards. The m_field object is changed in place,
+        /// including by failed attempts.
         /// </summary>
         private void btnOK_Click(object sender, System.EventArgs e)
         {            
@@ -459,7 +460,7 @@ namespace DbCapProfiles
                 return;
             }
             m_okclicked = true;
-            this.Hide();
+            this.DialogResult = DialogResult.OK;
         }
 
         /// <summary>

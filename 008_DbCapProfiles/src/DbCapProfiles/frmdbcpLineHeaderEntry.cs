@@ -166,10 +166,11 @@ namespace DbCapProfiles
 			if ( this.ValidateProperties() == false)
 				return;
 
-			// The form is hidden, not closed, so it stays alive and the caller can read OKClicked
-			// and LineHeader after it returns.
+			// Ending the modal loop through DialogResult hides the form without closing it, so it
+			// stays alive and the caller can read OKClicked and LineHeader after it returns (and,
+			// under Mono, the owner is enabled again, which Hide() does not do).
 			m_okclicked = true;
-			this.Hide();
+			this.DialogResult = DialogResult.OK;
 		}
 
 		/// <summary>

@@ -494,11 +494,12 @@ namespace DbCapProfiles
          {
             return false;
          }
-         if (nKeyIndex_pattern < 0 || nKeyIndex_pattern > gvSubProps.Rows.Count - 1)
+         // The pattern rows exist only when OCR is licensed (LoadGVSubPropsRows).
+         if (m_ocrlicensed && (nKeyIndex_pattern < 0 || nKeyIndex_pattern > gvSubProps.Rows.Count - 1))
          {
             return false;
          }
-         if (nKeyIndex_pattern_override < 0 || nKeyIndex_pattern_override > gvSubProps.Rows.Count - 1)
+         if (m_ocrlicensed && (nKeyIndex_pattern_override < 0 || nKeyIndex_pattern_override > gvSubProps.Rows.Count - 1))
          {
             return false;
          }

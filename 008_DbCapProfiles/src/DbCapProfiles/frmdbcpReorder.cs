@@ -76,10 +76,11 @@ namespace DbCapProfiles
         }
         private void btnOK_Click(object sender, System.EventArgs e)
         {
-            // The flag is set before hiding so the caller can tell OK from Cancel or closing.
+            // The flag is set before the modal loop ends so the caller can tell OK from Cancel or
+            // closing; DialogResult rather than Hide() also enables the owner again under Mono.
             m_okclicked = true;
             SaveIndexRefs();
-            Hide();
+            DialogResult = DialogResult.OK;
         }
         private void SaveIndexRefs()
         {

@@ -77,7 +77,7 @@ namespace DbCapProfiles
 
         /// <summary>
         /// Closes only when every check passes. Values go to the public properties and OKClicked is
-        /// set before Hide, so the caller reads them after the dialog goes away.
+        /// set before the modal loop ends, so the caller reads them after the dialog goes away.
         /// </summary>
         private void btnOK_Click(object sender, EventArgs e)
         {
@@ -97,9 +97,10 @@ namespace DbCapProfiles
             m_tbcdescription = utxttbc.Text;
             m_onholddescription = utxtonhold.Text;
             m_okclicked = true;
-            // Hide keeps the form alive so the caller can still read StateValue and the
-            // descriptions.
-            Hide();
+            // Ending the modal loop through DialogResult keeps the form alive so the caller can
+            // still read StateValue and the descriptions (and, under Mono, enables the owner again,
+            // which Hide() does not do).
+            DialogResult = DialogResult.OK;
         }
 
         /// <summary>

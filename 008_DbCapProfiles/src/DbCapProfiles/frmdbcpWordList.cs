@@ -44,10 +44,11 @@ namespace DbCapProfiles {
 	
 		private void btnOK_Click(object sender, EventArgs e) {
 			UpdateWords();
-			// The form is hidden rather than closed, so the caller can still read Words after the
-			// dialog returns.
+			// Ending the modal loop through DialogResult hides the form rather than closing it, so
+			// the caller can still read Words after the dialog returns (and, under Mono, the owner
+			// is enabled again, which Hide() does not do).
 			m_okclicked = true;
-			this.Hide();
+			this.DialogResult = DialogResult.OK;
 		}
 
 		private void UpdateWords() {
