@@ -226,8 +226,9 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGridColumn(string key) { Key = key; Header = new ColumnHeader(this); }
         public UltraGridColumn(string key, int index, object valueList, int sortIndex, SortIndicator sortIndicator, bool hidden) : this(key)
         {
-            this.valueList = valueList as IValueList; sort = sortIndicator; this.hidden = hidden;
+            this.valueList = valueList as IValueList; sort = sortIndicator; this.hidden = hidden; Sorted = sortIndex >= 0;
         }
+        internal bool Sorted;                // the band's rows are sorted on it (the designer's sort or the last header clicked)
         UltraGrid Grid { get { return Band == null ? null : Band.Grid; } }
         public string Key { get; private set; }
         public int Index { get { return Band == null ? -1 : Band.Columns.List.IndexOf(this); } }

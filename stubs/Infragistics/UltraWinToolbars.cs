@@ -85,12 +85,15 @@ namespace Infragistics.Win.UltraWinToolbars
             set
             {
                 var r = (StateButtonTool)Root;
+                if (r.isChecked == value) return;
                 r.isChecked = value;
                 foreach (var i in r.SharedProps.Items)
                 {
                     if (i is ToolStripButton) ((ToolStripButton)i).Checked = value;
                     if (i is ToolStripMenuItem) ((ToolStripMenuItem)i).Checked = value;
                 }
+                // A change from code is reported as a click is.
+                if (r.Manager != null) r.Manager.RaiseToolClick(r);
             }
         }
     }
@@ -217,8 +220,10 @@ namespace Infragistics.Win.UltraWinToolbars
             if (!root.SharedProps.Enabled || !root.SharedProps.Visible) return;
             var state = root as StateButtonTool;
             if (state != null) state.Checked = !state.Checked;
-            if (ToolClick != null) ToolClick(this, new ToolClickEventArgs(root));
+            else RaiseToolClick(root);
         }
+
+        internal void RaiseToolClick(ToolBase root) { if (ToolClick != null) ToolClick(this, new ToolClickEventArgs(root)); }
 
         // Rebuilds the strips from the toolbars and tools after every change.
         internal void Changed()
@@ -250,19 +255,22 @@ namespace Infragistics.Win.UltraWinToolbars
                 strip.Text = bar.Text;
                 strip.GripStyle = ToolStripGripStyle.Hidden;
                 strip.Dock = vertical ? DockStyle.Left : DockStyle.Top;
-                if (vertical) strip.LayoutStyle = ToolStripLayoutStyle.VerticalStackWithOverflow;
+                strip.LayoutStyle = vertical ? ToolStripLayoutStyle.VerticalStackWithOverflow : bar.IsMainMenuBar ? strip.LayoutStyle : ToolStripLayoutStyle.Flow;
                 if (UseLargeImagesOnToolbar && !bar.IsMainMenuBar) strip.ImageScalingSize = new Size(32, 32);
                 AddItems(strip.Items, bar.Tools, bar.IsMainMenuBar, UseLargeImagesOnToolbar && !bar.IsMainMenuBar);
-                if (strip.ImageScalingSize.Height == 32 && strip.Items.Cast<ToolStripItem>().Any(i => i.Image != null)) { strip.AutoSize = false; strip.Height = 40; }
                 area.Controls.Add(strip);
+                strip.SizeChanged += (s, e) => Fit(area);
             }
-            foreach (var a in Areas)
-            {
-                var strips = a.Controls.OfType<ToolStrip>().ToList();
-                if (a.Dock == DockStyle.Left || a.Dock == DockStyle.Right) a.Width = strips.Sum(s => s.PreferredSize.Width);
-                else a.Height = strips.Sum(s => s.AutoSize ? s.PreferredSize.Height : s.Height);
-            }
+            foreach (var a in Areas) Fit(a);
             HookShortcuts();
+        }
+
+        // The edge grows to its strips; a toolbar's strip wraps its tools onto more rows when the form is narrow.
+        static void Fit(UltraToolbarsDockArea a)
+        {
+            var strips = a.Controls.OfType<ToolStrip>().ToList();
+            if (a.Dock == DockStyle.Left || a.Dock == DockStyle.Right) a.Width = strips.Sum(s => s.PreferredSize.Width);
+            else a.Height = strips.Sum(s => s.LayoutStyle == ToolStripLayoutStyle.Flow ? s.Height : s.PreferredSize.Height);
         }
 
         IEnumerable<ToolBase> AllTools()

@@ -20,7 +20,9 @@ namespace Infragistics.Win
 
     public class FontData
     {
-        public DefaultableBoolean Italic { get; set; }
+        DefaultableBoolean italic;
+        internal Action Changed;
+        public DefaultableBoolean Italic { get { return italic; } set { italic = value; Changed?.Invoke(); } }
     }
 
     // BackColor (list items, grid cells) and FontData.Italic (grid headers) are read back; the rest is kept for the designer.
@@ -29,6 +31,7 @@ namespace Infragistics.Win
         Color backColor;
         readonly FontData fontData = new FontData();
         internal Action Changed;
+        public Appearance() { fontData.Changed = () => Changed?.Invoke(); }
         public Color BackColor { get { return backColor; } set { backColor = value; Changed?.Invoke(); } }
         public FontData FontData { get { return fontData; } }
         public Color BackColor2 { get; set; }
