@@ -343,11 +343,15 @@ Public Class DbLogViewTests
         SetToggles(False, False, False, False, False)
         Dim f = Open(Admin().@SID)
         Dim version As String = Nothing, logo As Image = Nothing
-        OnModal(Sub(box)
-                    version = box.Controls.Find("lblVersion", True)(0).Text
-                    logo = Part(Of PictureBox)(box, "pbLogo").Image
-                    box.Close()
-                End Sub)
+        Dim read As Action(Of Form) = Nothing
+        read = Sub(box)
+                   ' The box fills its texts when it is shown; until then, look again.
+                   If box.Controls.Find("lblVersion", True)(0).Text.Contains("{0}") Then OnModal(read) : Return
+                   version = box.Controls.Find("lblVersion", True)(0).Text
+                   logo = Part(Of PictureBox)(box, "pbLogo").Image
+                   box.Close()
+               End Sub
+        OnModal(read)
         Click(f, "AboutButton")
         Assert.Equal("Version " & GetType(DbLogViewMainForm).Assembly.GetName().Version.ToString(), version)
         Assert.NotNull(logo)

@@ -583,10 +583,14 @@ Public Class DbTableTests
         Assert.Equal("DbArchive (stand-in)", listed)
         Assert.Equal("Live : 127.0.0.1(" & Port & ")", Part(Of Control)(f, "UltraStatusBar1").Text)
         Assert.Equal("127.0.0.1", Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Name", ""))
-        OnModal(Sub(box)
-                    version = Part(Of Control)(box, "lblVersion").Text
-                    box.Close()
-                End Sub)
+        Dim read As Action(Of Form) = Nothing
+        read = Sub(box)
+                   ' The box fills its texts when it is shown; until then, look again.
+                   If Part(Of Control)(box, "lblVersion").Text.Contains("{0}") Then OnModal(read) : Return
+                   version = Part(Of Control)(box, "lblVersion").Text
+                   box.Close()
+               End Sub
+        OnModal(read)
         Click(f, "AboutButton")
         Assert.Equal("Version " & GetType(DbTableMainForm).Assembly.GetName().Version.ToString(), version)
         Dim archive = CType(GetType(DbTableMainForm).GetField("myArchive", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), DbArchive)
