@@ -66,9 +66,10 @@ case "$1" in
     names=()
     for proj in $(grep -o 'tests/[^"]*proj' JALVERIA.slnx); do
       name=$(basename "${proj%.*}"); names+=("$name")
-      # Mono may hang unloading a test domain that ran WinForms; one with an App.config needs its own domain.
+      # Each on a display of its own. Mono may hang unloading a test domain that ran WinForms; one with an
+      # App.config needs its own domain.
       domain=-noappdomain; [ -f "$(dirname "$proj")/App.config" ] && domain=
-      timeout 900 mono "$XUNIT" "$(dirname "$proj")/$BIN/$name.dll" -parallel none -noshadow $domain -xml "$OUT/results-$name.xml" || true
+      timeout 900 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$XUNIT" "$(dirname "$proj")/$BIN/$name.dll" -parallel none -noshadow $domain -xml "$OUT/results-$name.xml" || true
     done
     python3 - "$OUT" "${names[@]}" <<'PY'
 import os, sys, xml.etree.ElementTree as ET

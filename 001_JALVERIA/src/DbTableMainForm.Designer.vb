@@ -200,6 +200,7 @@ Partial Class DbTableMainForm
         ReorderButton_ButtonTool1.SharedPropsInternal.AppearancesLarge.Appearance = Appearance10
         ReorderButton_ButtonTool1.SharedPropsInternal.Caption = "Reorder Tables"
         ReloadMenu_ButtonTool1.SharedPropsInternal.Caption = "Reload from server"
+        ReloadMenu_ButtonTool1.SharedPropsInternal.Shortcut = System.Windows.Forms.Shortcut.F5
         ImportMenu_ButtonTool1.SharedPropsInternal.Caption = "Import from XML"
         ExportMenu_ButtonTool1.SharedPropsInternal.Caption = "Export to XML"
         ExitMenu_ButtonTool1.SharedPropsInternal.Caption = "E&xit"

@@ -212,6 +212,9 @@ Public Class DbTableTests
             Assert.DoesNotContain(name, Shown(f))
             Click(f, "ReloadButton")
             Assert.Contains(name, Shown(f))
+            Drop(name)
+            GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.F5)})
+            Assert.DoesNotContain(name, Shown(f))
         Finally
             f.Close()
             Drop(name)
