@@ -108,14 +108,19 @@ namespace Infragistics.Win.UltraWinEditors
             if (initializing) return;
             SuspendLayout();
             Controls.Clear();
-            int y = 0;
+            int x = 0, y = 0, w = 0;
             for (int i = 0; i < items.Count; i++)
             {
                 var index = i;
-                var rb = new RadioButton { Text = items[i].DisplayText, AutoSize = true, Location = new Point(0, y), Checked = i == checkedIndex };
+                var rb = new RadioButton { Text = items[i].DisplayText, AutoSize = true, Checked = i == checkedIndex };
+                rb.Size = rb.PreferredSize;
+                // An item that would not fit below the last starts a new column.
+                if (y > 0 && y + rb.Height > Height) { x += w; y = w = 0; }
+                rb.Location = new Point(x, y);
                 rb.CheckedChanged += (s, e) => { if (rb.Checked) checkedIndex = index; };
                 Controls.Add(rb);
-                y += rb.PreferredSize.Height + ItemSpacingVertical;
+                y += rb.Height + ItemSpacingVertical;
+                w = Math.Max(w, rb.Width + 8);
             }
             ResumeLayout();
         }

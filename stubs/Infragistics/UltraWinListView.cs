@@ -27,11 +27,12 @@ namespace Infragistics.Win.UltraWinListView
         internal UltraListView Owner;
         internal ColumnHeader Header;
         internal int width = 100;
+        internal bool WidthSet;
         string text;
         Sorting sorting;
         public string Key { get; set; }
         public string Text { get { return text ?? Key; } set { text = value; if (Header != null) Header.Text = Text; } }
-        public int Width { get { return Header != null ? Header.Width : width; } set { width = value; if (Header != null) Header.Width = value; } }
+        public int Width { get { return Header != null ? Header.Width : width; } set { width = value; WidthSet = true; if (Header != null) Header.Width = value; } }
         public DefaultableBoolean AllowSizing { get; set; }
         public DefaultableBoolean AllowSorting { get; set; }
         // One column at a time sorts the shown items; the order of Items stays as added.
@@ -255,12 +256,15 @@ namespace Infragistics.Win.UltraWinListView
         public void EndInit() { initializing = false; Sync(); }
 
         internal IEnumerable<UltraListViewColumnBase> AllColumns() { return new UltraListViewColumnBase[] { MainColumn }.Concat(SubItemColumns); }
-        internal List<ListViewItem> ShownSelection() { return base.SelectedItems.Cast<ListViewItem>().ToList(); }
+        // Read from the items: Mono's SelectedItems stays empty until the handle exists.
+        internal List<ListViewItem> ShownSelection() { return base.Items.Cast<ListViewItem>().Where(l => l.Selected).ToList(); }
 
         void Show(UltraListViewItem item)
         {
             var l = item.Shown;
             l.Text = item.Text;
+            // A main column of no set width widens to show its items whole.
+            if (MainColumn.Header != null && !MainColumn.WidthSet) MainColumn.Header.Width = Math.Max(MainColumn.Header.Width, TextRenderer.MeasureText(l.Text, Font).Width + 10);
             while (l.SubItems.Count > shownColumns.Count + 1) l.SubItems.RemoveAt(l.SubItems.Count - 1);
             while (l.SubItems.Count < shownColumns.Count + 1) l.SubItems.Add("");
             for (int i = 0; i < shownColumns.Count; i++) l.SubItems[i + 1].Text = Convert.ToString(item.SubItems.Get(shownColumns[i].Key).Value);
