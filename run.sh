@@ -69,7 +69,11 @@ case "$1" in
       # Each on a display of its own. Mono may hang unloading a test domain that ran WinForms; one with an
       # App.config needs its own domain.
       domain=-noappdomain; [ -f "$(dirname "$proj")/App.config" ] && domain=
-      timeout 900 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$XUNIT" "$(dirname "$proj")/$BIN/$name.dll" -parallel none -noshadow $domain -xml "$OUT/results-$name.xml" || true
+      # A runner that hangs (seen rarely under Mono) gets one more try; its failures count as they are.
+      for _ in 1 2; do
+        timeout 300 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$XUNIT" "$(dirname "$proj")/$BIN/$name.dll" -parallel none -noshadow $domain -xml "$OUT/results-$name.xml" || true
+        [ -f "$OUT/results-$name.xml" ] && break
+      done
     done
     python3 - "$OUT" "${names[@]}" <<'PY'
 import os, sys, xml.etree.ElementTree as ET
