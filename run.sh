@@ -69,10 +69,13 @@ case "$1" in
       # Each on a display of its own. Mono may hang unloading a test domain that ran WinForms; one with an
       # App.config needs its own domain.
       domain=-noappdomain; [ -f "$(dirname "$proj")/App.config" ] && domain=
-      # A runner that hangs (seen rarely under Mono) gets one more try; its failures count as they are.
+      # A runner that hangs or finds no display (both seen rarely here) gets one more try; test failures
+      # count as they are.
       for _ in 1 2; do
-        timeout 300 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$XUNIT" "$(dirname "$proj")/$BIN/$name.dll" -parallel none -noshadow $domain -xml "$OUT/results-$name.xml" || true
-        [ -f "$OUT/results-$name.xml" ] && break
+        rm -f "$OUT/results-$name.xml"
+        xvfb-run -a -s "-screen 0 1280x1024x24" timeout 300 mono "$XUNIT" "$(dirname "$proj")/$BIN/$name.dll" \
+          -parallel none -noshadow $domain -xml "$OUT/results-$name.xml" 2>&1 | tee "$OUT/log-$name.txt" || true
+        [ -f "$OUT/results-$name.xml" ] && ! grep -q "Could not open display" "$OUT/log-$name.txt" && break
       done
     done
     python3 - "$OUT" "${names[@]}" <<'PY'
