@@ -10,25 +10,17 @@ using Infragistics.Win.UltraWinGrid;
 using Infragistics.Win.UltraWinToolbars;
 using JALVERIA;
 using Xunit;
+using static FormDriver;
 
 namespace DbCapPerms.Tests
 {
     // The jobs of the DbCapture permissions editor, behind the licence check, against the DbCapture stand-in.
     public class DbCapPermsTests
     {
-        const BindingFlags All = BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Static;
         static int serial;
-        static string lastMessage;
 
         static string Unique(string what) { return "T007 " + what + " " + (DateTime.Now.Ticks / 10000 % 100000000) + "." + (++serial); }
 
-        static object Field(object o, string name) { return o.GetType().GetField(name, All).GetValue(o); }
-        static void SetField(object o, string name, object v) { o.GetType().GetField(name, All).SetValue(o, v); }
-        static object Call(object o, string name, params object[] args)
-        {
-            var t = o as Type ?? o.GetType();
-            return t.GetMethods(All).First(m => m.Name == name && m.GetParameters().Length == args.Length).Invoke(o is Type ? null : o, args);
-        }
 
         // The main form as OnFormShown leaves it: its steps up to the licence check, then the code after the check.
         static frmdbcaAccessLevels Open()
@@ -71,17 +63,7 @@ namespace DbCapPerms.Tests
         static string[] Row(frmdbcaAccessLevels f, string name) { return Rows(f).FirstOrDefault(r => r[0] == name); }
         static void Select(frmdbcaAccessLevels f, string name) { Call(f, "SelectSpecified", Rows(f).FindIndex(r => r[0] == name)); }
         static bool Dirty(frmdbcaAccessLevels f) { return Tools(f)["tbiSave"].SharedProps.Enabled; }
-        static ToolsCollection Tools(Form f) { return ((UltraToolbarsManager)Field(f, "ultraToolbarsManager1")).Tools; }
 
-        // Clicks the last button or menu item the toolbar stand-in shows for the tool key.
-        static void Click(Form f, string key)
-        {
-            var item = ((List<ToolStripItem>)Field(Tools(f)[key].SharedProps, "Items")).Last();
-            Assert.True(item.Enabled, key);
-            var menu = item.Owner as ContextMenuStrip;
-            if (menu != null) menu.Close();
-            item.PerformClick();
-        }
 
         const int LeftDown = 0x201, LeftUp = 0x202, LeftDouble = 0x203, RightDown = 0x204, RightUp = 0x205;
 
@@ -97,25 +79,7 @@ namespace DbCapPerms.Tests
                 Call(g, "WndProc", Message.Create(g.Handle, m, (IntPtr)(m == LeftUp || m == RightUp ? 0 : m == RightDown ? 2 : 1), at));
         }
 
-        // Acts on the next window shown that matches (a modal dialog or message box), from a timer of this thread.
-        static void WhenShown(Func<Form, bool> match, Action<Form> act)
-        {
-            var t = new Timer { Interval = 50 };
-            t.Tick += (s, e) =>
-            {
-                var m = Application.OpenForms.Cast<Form>().FirstOrDefault(x => x.Visible && match(x));
-                if (m == null) return;
-                t.Dispose();
-                act(m);
-            };
-            t.Start();
-        }
 
-        static void Answer(DialogResult r)
-        {
-            lastMessage = null;
-            WhenShown(x => x.GetType().Name == "MessageBoxForm", x => { lastMessage = (string)Field(x, "msgbox_text"); x.DialogResult = r; });
-        }
 
         // Fills the access level dialog when it shows (null keeps a field), clicks its tool, then OK.
         static void WhenDialog(string name, string description, string tool = null, Action<frmdbcaAccessLevel> check = null)

@@ -10,6 +10,7 @@ using Infragistics.Win.UltraWinTabControl;
 using Infragistics.Win.UltraWinTree;
 using Xunit;
 using static DbCapProfiles.Tests.DbCapProfilesTests;
+using static FormDriver;
 
 namespace DbCapProfiles.Tests
 {

@@ -12,27 +12,20 @@ using Infragistics.Win.UltraWinListView;
 using Infragistics.Win.UltraWinToolbars;
 using JALVERIA;
 using Xunit;
+using static FormDriver;
 
 namespace DbCapProfiles.Tests
 {
     // The jobs of the DbCapture profile manager, behind the licence check, against the DbCapture stand-in.
     public class DbCapProfilesTests
     {
-        const BindingFlags All = BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Static;
         const string Settings = "HKEY_CURRENT_USER\\Software\\ElviRa\\DbCapture\\Settings";
         static int serial;
-        internal static string lastMessage, refusal;
+        internal static string refusal;
 
         // A new profile name: a letter, then letters, digits and _.
         internal static string Unique(string what) { return "t8" + what + (DateTime.Now.Ticks / 10000 % 10000000) + "_" + (++serial); }
 
-        internal static object Field(object o, string name) { return o.GetType().GetField(name, All).GetValue(o); }
-        internal static void SetField(object o, string name, object v) { o.GetType().GetField(name, All).SetValue(o, v); }
-        internal static object Call(object o, string name, params object[] args)
-        {
-            var t = o as Type ?? o.GetType();
-            return t.GetMethods(All).First(m => m.Name == name && m.GetParameters().Length == args.Length).Invoke(o is Type ? null : o, args);
-        }
 
         // The main form as OnFormShown leaves it: its steps up to the licence check, then the code after the check.
         internal static frmdbcpProfiles Open()
@@ -102,7 +95,6 @@ namespace DbCapProfiles.Tests
         internal static string[] Row(frmdbcpProfiles f, string name) { return Rows(f).FirstOrDefault(r => r[0] == name); }
         internal static void Select(frmdbcpProfiles f, string name) { Call(f, "SelectItem", List(f), Rows(f).FindIndex(r => r[0] == name)); }
         internal static bool Dirty(frmdbcpProfiles f) { return Tools(f)["tbiSave"].SharedProps.Enabled; }
-        internal static ToolsCollection Tools(Form f) { return ((UltraToolbarsManager)Field(f, "ultraToolbarsManager1")).Tools; }
 
         internal static List<Profile> ServerProfiles(object session)
         {
@@ -136,36 +128,8 @@ namespace DbCapProfiles.Tests
             return n;
         }
 
-        // Clicks the last button or menu item the toolbar stand-in shows for the tool key.
-        internal static void Click(Form f, string key)
-        {
-            var item = ((List<ToolStripItem>)Field(Tools(f)[key].SharedProps, "Items")).Last();
-            Assert.True(item.Enabled, key);
-            var menu = item.Owner as ContextMenuStrip;
-            if (menu != null) menu.Close();
-            item.PerformClick();
-        }
 
-        // Acts on the next window shown that matches (a modal dialog or message box), from a timer of this thread.
-        internal static Timer WhenShown(Func<Form, bool> match, Action<Form> act)
-        {
-            var t = new Timer { Interval = 50 };
-            t.Tick += (s, e) =>
-            {
-                var m = Application.OpenForms.Cast<Form>().FirstOrDefault(x => x.Visible && match(x));
-                if (m == null) return;
-                t.Dispose();
-                act(m);
-            };
-            t.Start();
-            return t;
-        }
 
-        internal static Timer Answer(DialogResult r)
-        {
-            lastMessage = null;
-            return WhenShown(x => x.GetType().Name == "MessageBoxForm", x => { lastMessage = (string)Field(x, "msgbox_text"); x.DialogResult = r; });
-        }
 
         // Fills the profile dialog when it shows (null keeps a value), then clicks OK. A dialog that stays
         // open is cancelled, its message or name error kept in refusal.
