@@ -124,16 +124,23 @@ Public Class EditPCForm
         Next
         lvParent.EndUpdate()
 
-        ' The position is found again by exact-case name match. If no table matches, it stays -1,
-        ' which GetParentPos can never return, so no children are listed.
+        FindParentPos()
+        GetChildren()
+    End Sub
+
+    ''' <summary>
+    ''' The position is found again by exact-case name match. If no table matches, it stays -1,
+    ''' which GetParentPos can never return, so no children are listed.
+    ''' </summary>
+    Private Sub FindParentPos()
         pTablePos = -1
+        Dim i As Integer
         For i = 0 To myArchive.tableCount - 1
             If pTable.name.Equals(myArchive.tables(i).name) Then
                 pTablePos = i
                 Exit For
             End If
         Next
-        GetChildren()
     End Sub
 
     Private Sub RemoveChild()
@@ -237,6 +244,7 @@ Public Class EditPCForm
         End If
         ' The cache is reloaded even when the delete failed, so the list matches the server.
         myArchive.GetDocumentCache()
+        FindParentPos()
         GetChildren()
     End Sub
 

@@ -82,6 +82,7 @@ Public Class ReorderTablesForm
         s = ListBox1.Items(i - 1)
         ListBox1.Items.RemoveAt(i - 1)
         ListBox1.Items.Insert(i, s)
+        ListBox1.SelectedIndex = i - 1
 
     End Sub
 
@@ -102,6 +103,7 @@ Public Class ReorderTablesForm
         s = ListBox1.Items(i + 1)
         ListBox1.Items.RemoveAt(i + 1)
         ListBox1.Items.Insert(i, s)
+        ListBox1.SelectedIndex = i + 1
 
     End Sub
 

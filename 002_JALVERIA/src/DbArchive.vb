@@ -1166,8 +1166,8 @@ retry:
     Public Function ConvertBufToColumnExtensions(tablePos As Integer, offset As Integer, ByRef buf() As Byte) As Integer
         Dim i As Integer
         For i = 0 To tables(tablePos).columnCount - 1
-            tables(tablePos).columns(i).min = BitConverter.ToInt16(buf, offset)
-            tables(tablePos).columns(i).max = BitConverter.ToInt16(buf, offset + 4)
+            tables(tablePos).columns(i).min = BitConverter.ToInt32(buf, offset)
+            tables(tablePos).columns(i).max = BitConverter.ToInt32(buf, offset + 4)
             tables(tablePos).columns(i).dmin = BitConverter.ToDouble(buf, offset + 8)
             tables(tablePos).columns(i).dmax = BitConverter.ToDouble(buf, offset + 16)
             If (tables(tablePos).columns(i).flags And &H100) <> 0 Then

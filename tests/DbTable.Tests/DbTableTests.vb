@@ -320,7 +320,7 @@ Public Class DbTableTests
                             .Cells("Field Type").Value = 1
                             .Cells("Use Min Max").Value = True
                             .Cells("Min").Value = 1
-                            .Cells("Max").Value = 500
+                            .Cells("Max").Value = 99999
                             .Cells("Comment").Value = "pieces"
                         End With
                         grid.Rows(4).Cells("Max Length").Value = 80
@@ -342,7 +342,7 @@ Public Class DbTableTests
             Assert.Equal(16UI, t.flags)
             Assert.Equal({"ARCH_USER", "ARCH_DATE", "BLOB", "Note", "Qty"}, t.columns.Select(Function(c) c.name))
             Assert.Equal({9, 80}, {t.columns(3).fieldType, t.columns(3).maxLen})
-            Assert.Equal({1, 8, 1, 500}, {t.columns(4).fieldType, CInt(t.columns(4).flags), t.columns(4).min, t.columns(4).max})
+            Assert.Equal({1, 8, 1, 99999}, {t.columns(4).fieldType, CInt(t.columns(4).flags), t.columns(4).min, t.columns(4).max})
             Assert.Equal("pieces", t.columns(4).comment)
             ' Opened again, the field still shows Use Min Max, and saving again keeps its limits.
             Dim ticked As Object = Nothing
@@ -354,7 +354,7 @@ Public Class DbTableTests
                     End Sub)
             Click(f, "EditButton")
             Assert.Equal(True, ticked)
-            Assert.Equal({1, 500}, {Table(name).columns(4).min, Table(name).columns(4).max})
+            Assert.Equal({1, 99999}, {Table(name).columns(4).min, Table(name).columns(4).max})
         Finally
             f.Close()
             Drop(name)
@@ -451,10 +451,10 @@ Public Class DbTableTests
     End Sub
 
     <Fact>
-    Public Sub Job6_ParentAndChildren_NewChild_ExistingTableAsChild_RemoveChild_DeleteChild()
+    Public Sub Job6_ParentAndChildren_NewChild_ExistingTableAsChild_DeleteAChildBeforeItsParent_RemoveChild()
         Dim prefix = Unique("P"), parent = prefix & "Parent", old = prefix & "Old", made = prefix & "New"
-        MakeTable(parent)
         MakeTable(old)
+        MakeTable(parent)
         Extend(parent, 128 Or 4, Sub(c)
                                      c.name = "ChildID" : c.flags = 256 : c.prefix = prefix : c.maxLen = 16
                                  End Sub)
@@ -477,24 +477,26 @@ Public Class DbTableTests
                         fields.AddRange(a.FindTable(made).columns.Select(Function(c) c.name))
                         flags.Add(CUInt(Enumerable.Range(0, a.tableCount).First(Function(i) a.tables(i).name = parent)))
                         list.SelectedItems.Add(list.Items(old))
-                        Click(e, "RemoveChildButton")
-                        list.SelectedItems.Add(list.Items(made))
                         Reply(said, "Yes", e)
                         Click(e, "DeleteChildButton")
+                        children.AddRange(list.Items.Select(Function(i) i.Key))
+                        list.SelectedItems.Add(list.Items(made))
+                        Click(e, "RemoveChildButton")
                         children.Add(list.Items.Count.ToString())
                         e.Close()
                     End Sub)
             Click(f, "PCButton")
-            Assert.Equal({old, made, "0"}, children)
+            ' The deleted child stood before its parent, so the parent moved up one place.
+            Assert.Equal({old, made, made, "0"}, children)
             Assert.Equal({3, 3}, matches.Select(Function(m) CInt(m)))
             ' A child takes the parent's low flags without 128, adds 256 and the parent's position times 65536.
             Dim pos = flags(2)
             Assert.Equal({4UI + 256UI + pos * 65536UI, 4UI + 256UI + pos * 65536UI}, flags.Take(2))
             Assert.Equal({"ARCH_USER", "ARCH_DATE", "BLOB"}, fields)
-            Assert.Equal({"Are you sure you wish to delete table " & made}, said)
-            Assert.Null(Table(made))
-            Assert.Equal(4UI + pos * 65536UI, Table(old).flags)
-            Assert.Equal("", Part(Of UltraListView)(f, "UltraListView1").Items(old).SubItems("PC").Value)
+            Assert.Equal({"Are you sure you wish to delete table " & old}, said)
+            Assert.Null(Table(old))
+            Assert.Equal(4UI + (pos - 1UI) * 65536UI, Table(made).flags)
+            Assert.Equal("", Part(Of UltraListView)(f, "UltraListView1").Items(made).SubItems("PC").Value)
         Finally
             f.Close()
             Drop(made, old, parent)
@@ -502,10 +504,12 @@ Public Class DbTableTests
     End Sub
 
     <Fact>
-    Public Sub Job7_ReorderTables_MovesATableUpInTheServersOrder()
-        Dim first = Unique("ORDA"), second = Unique("ORDB")
-        MakeTable(first)
-        MakeTable(second)
+    Public Sub Job7_ReorderTables_TwoUpsMoveATableTwoPlacesInTheServersOrder()
+        ' Mono's list keeps the moved item selected only when it was the last one, so a fourth table follows.
+        Dim first = Unique("ORDA"), second = Unique("ORDB"), third = Unique("ORDC"), fourth = Unique("ORDD")
+        For Each name In {first, second, third, fourth}
+            MakeTable(name)
+        Next
         Dim f = Open()
         Dim listed As New List(Of String)
         Try
@@ -513,16 +517,17 @@ Public Class DbTableTests
             OnModal(Sub(box)
                         Dim list = Part(Of ListBox)(box, "ListBox1")
                         listed.AddRange(list.Items.Cast(Of String)())
-                        list.SelectedIndex = list.Items.IndexOf(second & "  (" & second & ")")
+                        list.SelectedIndex = list.Items.IndexOf(third & "  (" & third & ")")
+                        Part(Of Button)(box, "UpButton").PerformClick()
                         Part(Of Button)(box, "UpButton").PerformClick()
                         Part(Of Button)(box, "OKUButton").PerformClick()
                     End Sub)
             Click(f, "ReorderButton")
             Assert.DoesNotContain(listed, Function(s) s.StartsWith("_"))
-            Assert.Equal(Shown(f).IndexOf(first) - 1, Shown(f).IndexOf(second))
+            Assert.Equal({third, first, second, fourth}, Shown(f).Where(Function(n) {first, second, third, fourth}.Contains(n)))
         Finally
             f.Close()
-            Drop(first, second)
+            Drop(first, second, third, fourth)
         End Try
     End Sub
 
