@@ -253,6 +253,22 @@ namespace DbCapPerms.Tests
         }
 
         [Fact]
+        public void Job7_ChangeServer_OkReconnectsAndLeavesTheEditorEnabled()
+        {
+            var f = Open();
+            try
+            {
+                // The menu item is hidden; its handler, as the start's failed connection, opens the server dialog.
+                bool shown = false;
+                WhenShown(x => x is frmdbcaServerConnection, x => { shown = true; ((Button)Field(x, "btnOK")).PerformClick(); });
+                Assert.True((bool)Call(f, "ReconfigureServerConnection"));
+                Assert.True(shown);
+                Assert.True(f.Enabled);
+            }
+            finally { CloseDiscarding(f); }
+        }
+
+        [Fact]
         public void Rules_GroupAndChildTicks()
         {
             var d = new frmdbcaAccessLevel(new AccessLevel()) { OperationMode = frmdbcaAccessLevel.Operation_Mode.Add };

@@ -390,7 +390,8 @@ namespace DbCapPerms
       m_okclicked = true;
       // Hides instead of closing so the caller can read the properties afterwards. Cancel leaves
       // OKClicked and the held values untouched.
-      Hide();
+      // DialogResult rather than Hide(): under Mono only the former enables the owner again.
+      DialogResult = DialogResult.OK;
     }
 
     private void btnCancel_Click(object sender, EventArgs e)
