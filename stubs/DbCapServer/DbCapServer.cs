@@ -275,10 +275,7 @@ namespace DbCapServer
             {
                 int n = profile == null ? -1 : FindProfile(profile.Name);
                 if (n < 0)
-                {
-                    strerrmsg = "Profile does not exist";
-                    return false;
-                }
+                    return true; // nothing to remove, as for a profile deleted before it was ever saved
                 if (QueuedDocuments(profile.Name).Length > 0)
                 {
                     strerrmsg = "Documents owned by " + profile.Name + " are on the queue";

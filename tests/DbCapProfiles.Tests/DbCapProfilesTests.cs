@@ -210,6 +210,12 @@ namespace DbCapProfiles.Tests
                 Click(f, "tbiRefresh");
                 Select(f, gone);
                 Click(f, "tbiDelete");
+                // a profile added and deleted again before Save, so the server never held it
+                string never = Unique("never");
+                WhenProfile(never, "never saved");
+                Click(f, "tbiAdd");
+                Select(f, never);
+                Click(f, "tbiDelete");
                 // a header tag added to the profile whose documents are queued, as the field dialog adds one
                 Select(f, Queued);
                 WhenProfile(null, null, d =>
@@ -219,10 +225,13 @@ namespace DbCapProfiles.Tests
                 });
                 Click(f, "tbiEditProfile");
                 Assert.Null(refusal);
+                var box = Answer(DialogResult.OK);
                 Click(f, "tbiSave");
+                box.Dispose();
+                Assert.Null(lastMessage);
                 Assert.False(Dirty(f));
                 var server = ServerProfiles(Session(f));
-                Assert.DoesNotContain(server, p => p.Name == gone);
+                Assert.DoesNotContain(server, p => p.Name == gone || p.Name == never);
                 Assert.Contains(server.Single(p => p.Name == Queued).Fields, x => x.Name == tag);
                 Assert.Equal(Count(f, "SELECT doc_id FROM Queue WHERE profile = '" + Queued + "'"), Count(f, "SELECT doc_id FROM Tags WHERE tag = '" + tag + "'"));
                 var progress = Application.OpenForms.OfType<frmdbcpProgress>().Last();
