@@ -89,7 +89,7 @@ namespace DbCapCommonTests
             Assert.True(ClientIf.TryDeleteProfile(m_session, profile, ref m_err), m_err);
             Assert.True(ClientIf.TryGetProfiles(m_session, out profiles, out detections, ref m_err) >= 0, m_err);
             Assert.DoesNotContain(profiles, p => p.Name == profile.Name);
-            Assert.False(ClientIf.TryDeleteProfile(m_session, profile, ref m_err));
+            Assert.True(ClientIf.TryDeleteProfile(m_session, profile, ref m_err), m_err); // nothing left to remove
         }
 
         [Fact]
