@@ -26,32 +26,9 @@ namespace DbCapPerms.Tests
         static frmdbcaAccessLevels Open()
         {
             var f = new frmdbcaAccessLevels();
-            var timer = (Timer)Field(f, "timer1");
-            timer.Interval = int.MaxValue; // OnFormShown itself ends at the stand-in's licence refusal
-            f.Show();
-            Application.DoEvents();
-            timer.Enabled = false;
-            string err = "";
+            ShowConnected(f);
             Call(f, "BuildColumns");
             Call(f, "LoadLineGridColsFromReg");
-            Assert.True(DbLoginCmdClient.Connect("localhost", "32000", 66048, 33024, ref err), err);
-            Assert.True(DbLoginCmdClient.GrantSession("administrator", "administrator", "", ref err), err);
-            SetField(f, "m_dbliloggedon", true);
-            int port = 0;
-            string host = DbLoginIf.FindServer("Live", "DbCapture", "caputil", ref port);
-            Assert.Equal(Environment.GetEnvironmentVariable("DBCAP_PORT") ?? "31450", port.ToString());
-            var a = new object[] { host, port.ToString(), "", null, null, null, 0, "" };
-            Assert.True((bool)Call(typeof(DbLExtension), "GetServerConnection", a), (string)a[7]);
-            Assert.True((int)a[6] >= 107);
-            SetField(f, "m_servername", host);
-            SetField(f, "m_serverport", port.ToString());
-            Call(f, "UpdateStatusBar");
-            SetField(f, "m_wcfconnection", a[3]);
-            SetField(f, "m_session", a[4]);
-            SetField(f, "m_filetransfer", a[5]);
-            SetField(f, "m_serverversion", a[6]);
-            var user = (string)Call(typeof(DbLExtension).Assembly.GetType("DbLoginInterface.DbLoginFcnWrap"), "GetUserName");
-            Assert.True(ClientIf.TrySetEnvironment(a[4], user, ref err), err);
             // behind the check
             Assert.True((bool)Call(f, "GetAccessLevels", ""));
             Call(f, "RefreshHeaders");
@@ -343,29 +320,10 @@ namespace DbCapPerms.Tests
             finally { d.Close(); }
         }
 
-        class Host : DbLIF
-        {
-            public string Key;
-            public Bitmap Image;
-            public override ButtonTool AddButton(string key, string caption, string toolTip, Bitmap image) { Key = key; Image = image; return new ButtonTool(key); }
-            public override string FindServer(string envName, string appName, string tags, ref int serverPort) { return DbLoginIf.FindServer("Live", appName, tags, ref serverPort); }
-            public override string GetServerListXML() { return ""; }
-            public override int GetIFVer() { return 1; }
-        }
-
         [Fact]
         public void PlugIn_ButtonOpensTheEditorWhichEndsAtTheLicenceRefusal()
         {
-            string err = "";
-            Assert.True(DbLoginCmdClient.Connect("localhost", "32000", 66048, 33024, ref err), err);
-            Assert.True(DbLoginCmdClient.GrantSession("administrator", "administrator", "", ref err), err);
-            var host = new Host();
-            DbLExtension.InitIF(DbLoginCmdClient.GetSID(ref err), null, host);
-            Assert.Equal("DbCapPerms", host.Key);
-            Assert.NotNull(host.Image);
-            Answer(DialogResult.OK);
-            DbLExtension.ButtonClick("DbCapPerms");
-            Assert.Equal("You are not licensed to run this process, contact administrator.", lastMessage);
+            Assert.Equal("You are not licensed to run this process, contact administrator.", ClickPlugIn("DbCapPerms"));
         }
     }
 }

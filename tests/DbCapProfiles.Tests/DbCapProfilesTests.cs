@@ -31,31 +31,9 @@ namespace DbCapProfiles.Tests
         internal static frmdbcpProfiles Open()
         {
             var f = new frmdbcpProfiles();
-            var timer = (Timer)Field(f, "timer1");
-            timer.Interval = int.MaxValue; // OnFormShown itself ends at the stand-in's licence refusal
-            f.Show();
-            Application.DoEvents();
-            timer.Enabled = false;
+            var session = ShowConnected(f);
             string err = "";
-            Assert.True(DbLoginCmdClient.Connect("localhost", "32000", 66048, 33024, ref err), err);
-            Assert.True(DbLoginCmdClient.GrantSession("administrator", "administrator", "", ref err), err);
-            SetField(f, "m_dbliloggedon", true);
-            int port = 0;
-            string host = DbLoginIf.FindServer("Live", "DbCapture", "caputil", ref port);
-            Assert.Equal(Environment.GetEnvironmentVariable("DBCAP_PORT") ?? "31450", port.ToString());
-            var a = new object[] { host, port.ToString(), "", null, null, null, 0, "" };
-            Assert.True((bool)Call(typeof(DbLExtension), "GetServerConnection", a), (string)a[7]);
-            Assert.True((int)a[6] >= 107);
-            SetField(f, "m_servername", host);
-            SetField(f, "m_serverport", port.ToString());
-            Call(f, "UpdateStatusBar");
-            SetField(f, "m_wcfconnection", a[3]);
-            SetField(f, "m_session", a[4]);
-            SetField(f, "m_filetransfer", a[5]);
-            SetField(f, "m_serverversion", a[6]);
-            var user = (string)Call(typeof(DbLExtension).Assembly.GetType("DbLoginInterface.DbLoginFcnWrap"), "GetUserName");
-            Assert.True(ClientIf.TrySetEnvironment(a[4], user, ref err), err);
-            var licence = new object[] { a[4], "", "", false, false, false, "" };
+            var licence = new object[] { session, "", "", false, false, false, "" };
             Assert.True((int)Call(typeof(DbLExtension), "LicenceValidation", licence) <= 0);
             // behind the check, with the flags of a licence for OCR and line level
             SetField(f, "m_ocrlicensed", true);
@@ -68,7 +46,7 @@ namespace DbCapProfiles.Tests
             Candidates candidates;
             List<string> scripts;
             bool usedbase;
-            Assert.True(ClientIf.TryGetSupportDataForProfileMgr(a[4], out profilesdir, out queuedir, out templatedir, out dbformdir, out dbformcmd, out postcapturedir,
+            Assert.True(ClientIf.TryGetSupportDataForProfileMgr(session, out profilesdir, out queuedir, out templatedir, out dbformdir, out dbformcmd, out postcapturedir,
                 out profiles, out detections, out candidates, out scripts, out usedbase, ref err) >= 0, err);
             Assert.True(usedbase);
             SetField(f, "m_profilesdir", profilesdir);
@@ -507,29 +485,10 @@ namespace DbCapProfiles.Tests
             finally { CloseDiscarding(f); }
         }
 
-        class Host : DbLIF
-        {
-            public string Key;
-            public Bitmap Image;
-            public override ButtonTool AddButton(string key, string caption, string toolTip, Bitmap image) { Key = key; Image = image; return new ButtonTool(key); }
-            public override string FindServer(string envName, string appName, string tags, ref int serverPort) { return DbLoginIf.FindServer("Live", appName, tags, ref serverPort); }
-            public override string GetServerListXML() { return ""; }
-            public override int GetIFVer() { return 1; }
-        }
-
         [Fact]
         public void PlugIn_ButtonOpensTheManagerWhichEndsAtTheLicenceRefusal()
         {
-            string err = "";
-            Assert.True(DbLoginCmdClient.Connect("localhost", "32000", 66048, 33024, ref err), err);
-            Assert.True(DbLoginCmdClient.GrantSession("administrator", "administrator", "", ref err), err);
-            var host = new Host();
-            DbLExtension.InitIF(DbLoginCmdClient.GetSID(ref err), null, host);
-            Assert.Equal("DbCapProfiles", host.Key);
-            Assert.NotNull(host.Image);
-            Answer(DialogResult.OK);
-            DbLExtension.ButtonClick("DbCapProfiles");
-            Assert.Equal("You are not licensed to run this process, contact administrator", lastMessage);
+            Assert.Equal("You are not licensed to run this process, contact administrator", ClickPlugIn("DbCapProfiles"));
         }
     }
 }
