@@ -185,6 +185,15 @@ namespace DbCapPerms
             {
                 utxtName.ReadOnly = true;
             }
+
+            // ReadOnly also locks the description, the permission grid and the toolbar shortcuts.
+            if (m_operationmode == Operation_Mode.ReadOnly)
+            {
+                utxtDescription.ReadOnly = true;
+                EnableProperties(false);
+                ultraToolbarsManager1.Tools["tbiFullControl"].SharedProps.Enabled = false;
+                ultraToolbarsManager1.Tools["tbiReadOnly"].SharedProps.Enabled = false;
+            }
         }
 
         /// <summary>
