@@ -269,6 +269,9 @@ namespace DbCapPerms
             }
             catch (Exception ex)
             {
+                WaitCursorEnabled(false);
+                ErrorAlert(MessageFactory.GetString("DbCapPerms_MessageBox_Title", "Permissions"), ex.Message);
+                Close();
                
 
             }
