@@ -147,6 +147,11 @@ namespace DbLoginInterface
 					return false;
 				}
 			}
+			else
+			{
+				strerrmsg = "No password has been passed to grant session";
+				return false;
+			}
 			return true;
 		}
 
