@@ -36,6 +36,10 @@ namespace DbCapCommon
             {
                 sw.WriteLine("Locate:" + objtemplatedetecttype.Locate);
             }
+            if (objtemplatedetecttype.TemplateType == "256")
+            {
+                sw.WriteLine("DistanceConst:" + objtemplatedetecttype.FloatingDistanceConst);
+            }
             // Country is skipped for the floating type and for the REG format. The custom check
             // below still reads Country, so it must not be null.
             if (objtemplatedetecttype.TemplateType != "256" 
