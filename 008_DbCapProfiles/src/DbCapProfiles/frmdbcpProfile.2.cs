@@ -633,7 +633,7 @@ namespace DbCapProfiles
          }
          //
          // Selected node must be valid otherwise we get an exception gvSubProps.DataSource: 'this.tvSubProps.ActiveNode.Parent.Key' threw an exception of type 'System.NullReferenceException'
-         if (tvSubProps.ActiveNode.Parent != null && tvSubProps.ActiveNode.Parent.Key == "TVHEADERROOT")
+         if (tvSubProps.ActiveNode != null && tvSubProps.ActiveNode.Parent != null && tvSubProps.ActiveNode.Parent.Key == "TVHEADERROOT")
          {  // Validate data in any field record in edit mode, other record types have no fields in their grid.
             // The field is looked up by node key; a null result skips grid validation instead of
             // failing.
