@@ -305,8 +305,8 @@ namespace DbCapProfiles
             {
                 m_selectedentity = null;
             }
-            // The button and caption setters read ActiveNode.Parent without a null check, so they
-            // rely on the tree having an active node when this runs.
+            // The button and caption setters treat a missing active node like a node without a
+            // parent, so they are safe to call before the null check below.
             SetCommandButtonsEnabled();
             SetPropertiesCaption();
 
@@ -376,7 +376,7 @@ namespace DbCapProfiles
             bool benabledelete_edit = false;
             ubtnAppend.Enabled = true;
             ubtnOrder.Enabled = true;
-            if (tvSubProps.ActiveNode.Parent != null)
+            if (tvSubProps.ActiveNode != null && tvSubProps.ActiveNode.Parent != null)
             {
                 if (tvSubProps.ActiveNode.Parent.Key == "TVHEADERROOT")
                 {
@@ -393,7 +393,7 @@ namespace DbCapProfiles
 
         private void SetPropertiesCaption()
         {
-            if (tvSubProps.ActiveNode.Parent != null && tvSubProps.ActiveNode.Parent.Key == "TVHEADERROOT")
+            if (tvSubProps.ActiveNode != null && tvSubProps.ActiveNode.Parent != null && tvSubProps.ActiveNode.Parent.Key == "TVHEADERROOT")
             {
                 Field objfield = FindFieldFromKey(tvSubProps.ActiveNode.Key);
                 if (objfield == null)
@@ -403,7 +403,7 @@ namespace DbCapProfiles
                 }
                 ugpFieldProps.Text = String.Format(MessageFactory.GetString("DbCapProfiles_Profile_FieldPropsLabel", "Field properties for {0}"), objfield.Name);
             }
-            else if (tvSubProps.ActiveNode.Parent != null && tvSubProps.ActiveNode.Parent.Key == "TVLINECOLUMNROOT")
+            else if (tvSubProps.ActiveNode != null && tvSubProps.ActiveNode.Parent != null && tvSubProps.ActiveNode.Parent.Key == "TVLINECOLUMNROOT")
             {
                 LineHeader objlinehdr = FindLineHeaderFromKey(tvSubProps.ActiveNode.Key);
                 if (objlinehdr == null)
