@@ -786,7 +786,7 @@ namespace DbCapProfiles
         private bool ErrorCellFound(UltraGrid ultragrid, ref int rowidx, ref int colidx)
         {
             DataTable dt = (DataTable)ultragrid.DataSource;
-            DataRow dr = dt.Rows[0];
+            DataRow dr = dt.Rows.Count > 0 ? dt.Rows[0] : null;
 
             rowidx = 0;
             while (rowidx < ultragrid.Rows.Count)
