@@ -319,6 +319,7 @@ namespace DbCapProfiles
             {
                 ErrorAlert(MessageFactory.GetString("DbCapProfiles_MessageBox_Title", "Profiles"), strerrmsg);
                 Close();
+                return;
             }
 
             WaitCursorEnabled(true);
@@ -344,6 +345,7 @@ namespace DbCapProfiles
             {
                 ErrorAlert(MessageFactory.GetString("DbCapProfiles_MessageBox_Title", "Profiles"), strerrmsg);
                 Close();
+                return;
             }
             // The profile manager works only against a SQL Server back end, because delete checks
             // and queue updates query the Queue table directly.
@@ -351,6 +353,7 @@ namespace DbCapProfiles
             {
                 ErrorAlert(MessageFactory.GetString("DbCapProfiles_MessageBox_Title", "Profiles"), MessageFactory.GetString("DbCapProfiles_SQLServerRequired", "Profile manager requires SQL Server system."));
                 Close();
+                return;
             }
 
             // Flattens the candidate references into a list of names. The profile dialog and
@@ -568,9 +571,10 @@ namespace DbCapProfiles
             Profile pf = null;
             TemplateDetectTypes templatedetection = null;
             ProfileProperties profileprops = null;
+            int ntemplateidx = 0;
 
             // Both template lists must be non-empty and of equal length. The template detection is
-            // taken from index 0 below, whichever template profile was picked.
+            // taken from the same index as the template profile that was picked.
             if (m_profiles_new.Count == 0)
             {
                 ErrorAlert(MessageFactory.GetString("DbCapProfiles_MessageBox_Title", "Profiles"), "No profile structure data has been provided.");
@@ -605,6 +609,7 @@ namespace DbCapProfiles
                             if (frmcombo.SelectedIndex < m_profiles_new.Count)
                             {
                                 pf = m_profiles_new[frmcombo.SelectedIndex].Copy();
+                                ntemplateidx = frmcombo.SelectedIndex;
                             }
                         }
                     }
@@ -620,7 +625,7 @@ namespace DbCapProfiles
             // rather than reusing the template's name.
             pf.Name = "";
             pf.DisplayName = "";
-            templatedetection = m_templatedetections_new[0].Copy();
+            templatedetection = m_templatedetections_new[ntemplateidx].Copy();
 
             profileprops = new ProfileProperties();
             profileprops.Profile = pf;
