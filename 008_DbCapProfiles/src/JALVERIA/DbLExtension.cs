@@ -219,9 +219,10 @@ namespace JALVERIA
 
       catch(Exception ex)
       {
-        // Exceptions are only shown in a message box, and control then reaches return true.
-        // Callers cannot rely on a true result meaning a connection exists.
+        // Exceptions are shown in a message box and reported as a failed connection.
         System.Windows.Forms.MessageBox.Show(ex.ToString());
+        strerrmsg = ex.Message;
+        return false;
       }
       return true;
     }
