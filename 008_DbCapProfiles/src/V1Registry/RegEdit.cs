@@ -140,7 +140,7 @@ namespace V1Registry
         {
             try
             {
-                RegistryKey rkey = Registry.CurrentUser.OpenSubKey(key);
+                RegistryKey rkey = Registry.CurrentUser.OpenSubKey(key, true);
 
                 if (rkey != null) rkey.DeleteValue(name);
                 return true;
