@@ -235,7 +235,7 @@ namespace DbCapProfiles.Tests
                 second.DisplayName = "Second template";
                 second.Fields.RemoveAt(0);
                 templates.Add(second);
-                ((List<TemplateDetectTypes>)Field(f, "m_templatedetections_new")).Add(new TemplateDetectTypes());
+                ((List<TemplateDetectTypes>)Field(f, "m_templatedetections_new")).Add(new TemplateDetectTypes { Validate = 7 });
                 List<string> offered = null;
                 WhenShown(x => x is frmCombo, x => { offered = ((frmCombo)x).ListItems; ((ComboBox)Field(x, "ucbList")).SelectedIndex = 1; ((Button)Field(x, "btnOk")).PerformClick(); });
                 WhenProfile(name, "added", d => editable = !((TextBoxBase)Field(d, "utxtName")).ReadOnly);
@@ -246,6 +246,8 @@ namespace DbCapProfiles.Tests
                 Assert.Equal(new[] { name, "added" }, Row(f, name));
                 Select(f, name);
                 Assert.Equal(second.Fields.Select(x => x.Name), ((ProfileProperties)List(f).SelectedItems[0].Tag).Profile.Fields.Select(x => x.Name));
+                // and the template detection of the template picked, not the first one's
+                Assert.Equal(7, ((ProfileProperties)List(f).SelectedItems[0].Tag).TemplateDetection.Validate);
                 Assert.True(Dirty(f));
 
                 Select(f, name);
