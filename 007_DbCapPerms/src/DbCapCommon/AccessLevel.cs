@@ -464,8 +464,8 @@ namespace DbCapCommon
         }
 
         /// <summary>
-        /// Overwrites this instance with the values from the argument and returns this; the
-        /// argument is not changed.
+        /// Copies this instance's values into the argument and returns this; this instance is
+        /// not changed.
         /// </summary>
         public AccessLevel Copy(AccessLevel objaccesslevel)
         {
