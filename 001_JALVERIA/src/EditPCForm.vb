@@ -15,22 +15,22 @@ Public Class EditPCForm
     ''' Maps field type codes to localized names. Any code not listed gives "UNKNOWN".
     ''' </summary>
     Private Function GetTypeName(ByVal iType As Integer) As String
-        If iType = 9 Then Return MessageFactory.GetString("DBTABLE_FT_String", "String")
-        If iType = 10 Then Return MessageFactory.GetString("DBTABLE_FT_Date", "Date")
-        If iType = 8 Then Return MessageFactory.GetString("DBTABLE_FT_Floating_Point", "Floating Point")
-        If iType = 13 Then Return MessageFactory.GetString("DBTABLE_FT_Currency", "Currency")
-        If iType = 1 Then Return MessageFactory.GetString("DBTABLE_FT_Integer", "Integer")
-        If iType = 12 Then Return MessageFactory.GetString("DBTABLE_FT_BLOB", "BLOB")
-        If iType = 14 Then Return MessageFactory.GetString("DBTABLE_FT_ASCII", "ASCII")
-        If iType = 15 Then Return MessageFactory.GetString("DBTABLE_FT_UTF-8", "UTF-8")
+        If iType = DBA_FT.FT_STRING Then Return MessageFactory.GetString("DBTABLE_FT_String", "String")
+        If iType = DBA_FT.FT_DATE Then Return MessageFactory.GetString("DBTABLE_FT_Date", "Date")
+        If iType = DBA_FT.FT_FLOATING_POINT Then Return MessageFactory.GetString("DBTABLE_FT_Floating_Point", "Floating Point")
+        If iType = DBA_FT.FT_CURRENCY Then Return MessageFactory.GetString("DBTABLE_FT_Currency", "Currency")
+        If iType = DBA_FT.FT_INTEGER Then Return MessageFactory.GetString("DBTABLE_FT_Integer", "Integer")
+        If iType = DBA_FT.FT_BLOB Then Return MessageFactory.GetString("DBTABLE_FT_BLOB", "BLOB")
+        If iType = DBA_FT.FT_ASCII Then Return MessageFactory.GetString("DBTABLE_FT_ASCII", "ASCII")
+        If iType = DBA_FT.FT_UTF8 Then Return MessageFactory.GetString("DBTABLE_FT_UTF-8", "UTF-8")
 
-        If iType = 2 Then Return MessageFactory.GetString("DBTABLE_FT_Int32", "Int32")
-        If iType = 3 Then Return MessageFactory.GetString("DBTABLE_FT_Int16", "Int16")
-        If iType = 4 Then Return MessageFactory.GetString("DBTABLE_FT_Int8", "Int8")
-        If iType = 5 Then Return MessageFactory.GetString("DBTABLE_FT_Byte", "Byte")
-        If iType = 6 Then Return MessageFactory.GetString("DBTABLE_FT_Word", "Word")
-        If iType = 7 Then Return MessageFactory.GetString("DBTABLE_FT_DWord", "DWord")
-        If iType = 11 Then Return MessageFactory.GetString("DBTABLE_FT_Time", "Time - not used")
+        If iType = DBA_FT.FT_INT32 Then Return MessageFactory.GetString("DBTABLE_FT_Int32", "Int32")
+        If iType = DBA_FT.FT_INT16 Then Return MessageFactory.GetString("DBTABLE_FT_Int16", "Int16")
+        If iType = DBA_FT.FT_INT8 Then Return MessageFactory.GetString("DBTABLE_FT_Int8", "Int8")
+        If iType = DBA_FT.FT_BYTE Then Return MessageFactory.GetString("DBTABLE_FT_Byte", "Byte")
+        If iType = DBA_FT.FT_WORD Then Return MessageFactory.GetString("DBTABLE_FT_Word", "Word")
+        If iType = DBA_FT.FT_DWORD Then Return MessageFactory.GetString("DBTABLE_FT_DWord", "DWord")
+        If iType = DBA_FT.FT_TIME Then Return MessageFactory.GetString("DBTABLE_FT_Time", "Time - not used")
 
         Return MessageFactory.GetString("DBTABLE_FT_Unknown", "UNKNOWN")
     End Function

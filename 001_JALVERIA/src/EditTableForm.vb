@@ -193,7 +193,7 @@ Public Class EditTableForm
     ''' Types 9, 14 and 15 carry a Max Length; all other types leave it unset.
     ''' </summary>
     Private Function IsStringType(ByVal ft As Integer) As Boolean
-        Return (ft = 9) Or (ft = 14) Or (ft = 15)
+        Return (ft = DBA_FT.FT_STRING) Or (ft = DBA_FT.FT_ASCII) Or (ft = DBA_FT.FT_UTF8)
     End Function
 
     Private Function Match(ByVal s1 As String, ByVal s2 As String) As Boolean
@@ -313,7 +313,7 @@ Public Class EditTableForm
                 tRow.SetCellValue("Hidden", (.flags And 2) > 0)
                 tRow.SetCellValue("System", (.flags And 1) > 0)
                 tRow.SetCellValue("Use Min Max", (.flags And 8) > 0)
-                If .fieldType = 8 Then
+                If .fieldType = DBA_FT.FT_FLOATING_POINT Then
                     tRow.SetCellValue("Min", .dmin)
                     tRow.SetCellValue("Max", .dmax)
                 Else
@@ -351,7 +351,7 @@ Public Class EditTableForm
                     End If
                     .indexed = CInt(tRow.Cells("Indexed").Value)
                     .comment = CStr(tRow.Cells("Comment").Value)
-                    If .fieldType = 8 Then
+                    If .fieldType = DBA_FT.FT_FLOATING_POINT Then
                         .dmin = CDbl(tRow.Cells("Min").Value)
                         .dmax = CDbl(tRow.Cells("Max").Value)
                     Else
@@ -544,7 +544,7 @@ Public Class EditTableForm
                     ' in dmin/dmax; all other types use integer min/max.
                     If CBool(tRow.GetCellValue("Use Min Max")) Then
                         Try
-                            If .fieldType = 8 Then
+                            If .fieldType = DBA_FT.FT_FLOATING_POINT Then
                                 .dmin = CDbl(tRow.GetCellValue("Min"))
                                 .dmax = CDbl(tRow.GetCellValue("Max"))
                             Else
