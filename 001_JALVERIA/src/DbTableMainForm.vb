@@ -243,9 +243,9 @@ Public Class DbTableMainForm
 
         ' Flag bit 128 marks a parent table and bit 256 a child. A parent cannot be deleted while
         ' any child still names it as parent, so every child in the cache is checked first.
-        If (tFound.flags And 128UL) > 0 Then
+        If (tFound.flags And DBA_DF.PARENT) > 0 Then
             For i As Integer = 0 To myArchive.tableCount - 1
-                If ((myArchive.tables(i).flags And 256UL) > 0) Then
+                If ((myArchive.tables(i).flags And DBA_DF.CHILD) > 0) Then
                     ' A child's parent index is kept in bits 16 to 23 of its flags. For example,
                     ' flags &H30100 (196864) gives 196864 / 65536 = 3, then 3 And &HFF = 3, so
                     ' tables(3) is the parent. An index of 0 is treated as no parent.
@@ -335,11 +335,11 @@ Public Class DbTableMainForm
 
             itm.Value = myArchive.tables(i).name
             itm.SubItems("DisplayName").Value = myArchive.tables(i).displayName
-            If (myArchive.tables(i).flags And 128UL) > 0 Then
+            If (myArchive.tables(i).flags And DBA_DF.PARENT) > 0 Then
                 itm.SubItems("PC").Value = MessageFactory.GetString("DBTABLE_PARENT", "Parent")
                 foundPC = True
             Else
-                If (myArchive.tables(i).flags And 256UL) > 0 Then
+                If (myArchive.tables(i).flags And DBA_DF.CHILD) > 0 Then
                     ' This decodes the parent index the same way as in DeleteSelectedTable: bits
                     ' 16 to 23 of flags, used directly as an index into myArchive.tables.
                     Dim parent = (((CLng((myArchive.tables(i).flags) / 65536)) And &HFF))

@@ -46,16 +46,16 @@ Public Class DocFlagsForm
         childPrefix = "" 'reset
 
         ' Adding works like Or here because every bit added below was just cleared.
-        If HiddenCB.Checked Then flags += &H2
-        If SystemCB.Checked Then flags += &H1
-        If VerifyCB.Checked Then flags += &H4
-        If NoDbformCB.Checked Then flags += &H8
-        If AuditAddCB.Checked Then flags += &H10
-        If AuditUpdateCB.Checked Then flags += &H40
-        If AuditDeleteCB.Checked Then flags += &H20
+        If HiddenCB.Checked Then flags += DBA_DF.HIDDEN
+        If SystemCB.Checked Then flags += DBA_DF.SYSTEM
+        If VerifyCB.Checked Then flags += DBA_DF.VERIFY
+        If NoDbformCB.Checked Then flags += DBA_DF.NO_DBFORM_ON_ADD
+        If AuditAddCB.Checked Then flags += DBA_DF.AUDIT_ADD
+        If AuditUpdateCB.Checked Then flags += DBA_DF.AUDIT_UPDATE
+        If AuditDeleteCB.Checked Then flags += DBA_DF.AUDIT_DELETE
         ' assign parent/child table support information
         If ParentCB.Checked Then
-            flags += &H80
+            flags += DBA_DF.PARENT
             'Validate child Prefix
 
             If IsValidPrefix() Then
@@ -68,7 +68,7 @@ Public Class DocFlagsForm
                 Exit Sub
             End If
 
-            If AutoCreateChildCB.Checked Then flags += &H200 'v3 TBF_AUTO_CREATE_CHILD
+            If AutoCreateChildCB.Checked Then flags += DBA_DF.AUTO_CREATE_CHILD 'v3 TBF_AUTO_CREATE_CHILD
         End If
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -88,18 +88,18 @@ Public Class DocFlagsForm
     Private Sub DocFlagsForm_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         COA.Globalization.UIFactory.Instance.AddForm(Me)
 
-        HiddenCB.Checked = ((flags And &H2) > 0)
-        SystemCB.Checked = ((flags And &H1) > 0)
-        VerifyCB.Checked = ((flags And &H4) > 0)
-        NoDbformCB.Checked = ((flags And &H8) > 0)
-        AuditAddCB.Checked = ((flags And &H10) > 0)
-        AuditDeleteCB.Checked = ((flags And &H20) > 0)
-        AuditUpdateCB.Checked = ((flags And &H40) > 0)
+        HiddenCB.Checked = ((flags And DBA_DF.HIDDEN) > 0)
+        SystemCB.Checked = ((flags And DBA_DF.SYSTEM) > 0)
+        VerifyCB.Checked = ((flags And DBA_DF.VERIFY) > 0)
+        NoDbformCB.Checked = ((flags And DBA_DF.NO_DBFORM_ON_ADD) > 0)
+        AuditAddCB.Checked = ((flags And DBA_DF.AUDIT_ADD) > 0)
+        AuditDeleteCB.Checked = ((flags And DBA_DF.AUDIT_DELETE) > 0)
+        AuditUpdateCB.Checked = ((flags And DBA_DF.AUDIT_UPDATE) > 0)
 
         'Only show parent checkbox on old archives with old table flags
         ParentCB.Visible = ((flags And &H100) = 0) 'do not show on old PD
-        ParentCB.Checked = ((flags And &H80) > 0)
-        AutoCreateChildCB.Checked = ((flags And &H200) > 0) 'TBF_AUTO_CREATE_CHILD is 512 
+        ParentCB.Checked = ((flags And DBA_DF.PARENT) > 0)
+        AutoCreateChildCB.Checked = ((flags And DBA_DF.AUTO_CREATE_CHILD) > 0) 'TBF_AUTO_CREATE_CHILD is 512 
 
         AutoCreateChildCB.Visible = ParentCB.Checked
         lblChildPrefix.Visible = AutoCreateChildCB.Visible

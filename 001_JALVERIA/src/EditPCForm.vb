@@ -52,7 +52,7 @@ Public Class EditPCForm
         lvChildren.Items.Clear()
         Dim i As Integer
         For i = 0 To myArchive.tableCount - 1
-            If (myArchive.tables(i).flags And 256) Then
+            If (myArchive.tables(i).flags And DBA_DF.CHILD) Then
                 If GetParentPos(myArchive.tables(i).flags) = pTablePos Then
                     Dim X As Integer = 0
                     Dim cTable As rowFormatStruct = myArchive.tables(i)
@@ -92,7 +92,7 @@ Public Class EditPCForm
 
         ' If the form is opened on a child table, it switches to that child's parent. Position 0
         ' and positions past the table list are refused.
-        If pTable.flags And 256 Then
+        If pTable.flags And DBA_DF.CHILD Then
             pTablePos = (pTable.flags / 65536) And 255
             If pTablePos < 1 Or pTablePos >= myArchive.tableCount Then
                 MsgBox(MessageFactory.GetString("DBTABLE_INVALID_C_PARENT", "Table has an invalid parent") & Environment.NewLine & initialTable)
@@ -105,7 +105,7 @@ Public Class EditPCForm
 
         ' A parent must not be a system table (name starting with "_") and must have bit 128 set.
         ' AddNewChild and AddExistingChild rely on that bit when they subtract 128.
-        If pTable.name.StartsWith("_") Or (pTable.flags And 128) = 0 Then
+        If pTable.name.StartsWith("_") Or (pTable.flags And DBA_DF.PARENT) = 0 Then
             MsgBox(MessageFactory.GetString("DBTABLE_INVALID_PARENT", "Table is an invalid parent") & Environment.NewLine & pTable.name)
             Me.Close()
             Return
@@ -175,7 +175,7 @@ Public Class EditPCForm
 
         ' Only tables with bit 256 are listed, so this clears that bit. The parent position in the
         ' high bits is left as it is.
-        cTable.flags -= 256
+        cTable.flags -= DBA_DF.CHILD
 
         Dim i As Integer
         ' Only the first column with bit 256 is cleared, and its prefix is emptied.
@@ -292,10 +292,10 @@ Public Class EditPCForm
         ' Takes the parent's low 16 bits, clears bit 128, sets the child bit 256, then clears 512
         ' and adds the parent position. With parent flags 128 and position 3 the result is 256 + 3
         ' * 65536 = 196864.
-        cHDR.flags = (pHDR.flags And 65535) - 128 + 256
+        cHDR.flags = (pHDR.flags And 65535) - DBA_DF.PARENT + DBA_DF.CHILD
 
-        If cHDR.flags And 512 Then
-            cHDR.flags = cHDR.flags - 512
+        If cHDR.flags And DBA_DF.AUTO_CREATE_CHILD Then
+            cHDR.flags = cHDR.flags - DBA_DF.AUTO_CREATE_CHILD
         End If
 
         cHDR.flags = cHDR.flags + (pTablePos * 65536)
@@ -391,10 +391,10 @@ Public Class EditPCForm
             Exit Sub
         End If
 
-        i_Child.flags = (i_Parent.flags And 65535) - 128 + 256
+        i_Child.flags = (i_Parent.flags And 65535) - DBA_DF.PARENT + DBA_DF.CHILD
 
-        If i_Child.flags And 512 Then
-            i_Child.flags = i_Child.flags - 512
+        If i_Child.flags And DBA_DF.AUTO_CREATE_CHILD Then
+            i_Child.flags = i_Child.flags - DBA_DF.AUTO_CREATE_CHILD
         End If
 
         i_Child.flags = i_Child.flags + (pTablePos * 65536)

@@ -256,7 +256,7 @@ Public Class EditTableForm
 
         ' Flag 128 marks the table as a parent. Exactly one row must then be the child identifier,
         ' and it must be FT_STRING.
-        If (curDoc.flags And 128) <> 0 Then
+        If (curDoc.flags And DBA_DF.PARENT) <> 0 Then
             'Validate that only one ChildId is selected, and if it is, that it's a string of 127 chars or less
             found = False
             For i = 0 To ugTable.Rows.Count - 1
@@ -290,7 +290,7 @@ Public Class EditTableForm
 
         ' The ChildID column is visible only for parent tables (flag 128).
         ugTable.DisplayLayout.Bands(0).Columns("ChildID").Hidden = _
-            ((curDoc.flags And 128) = 0)
+            ((curDoc.flags And DBA_DF.PARENT) = 0)
 
         ' Clears first so repeated rebuilds, for example after SetDocOptions, do not append.
         UltraDataSource1.Rows.Clear()
@@ -653,7 +653,7 @@ Public Class EditTableForm
         ' Marks the parent setting read-only when any table with flag 256 points back at this
         ' table. Only in-range positions are compared; the first match is enough.
         For i = 0 To myArchive.tableCount - 1
-            If (myArchive.tables(i).flags And 256) <> 0 Then
+            If (myArchive.tables(i).flags And DBA_DF.CHILD) <> 0 Then
                 pos = GetParentPos(myArchive.tables(i).flags)
                 If pos > -1 And pos < myArchive.tableCount Then
 
@@ -670,7 +670,7 @@ Public Class EditTableForm
 
             ' Flag 512 copies the new prefix onto the first column that holds flag 256; without it
             ' the prefix is kept only in childPrefix, which UpdateDocument applies at save.
-            If (curDoc.flags And 512) > 0 Then
+            If (curDoc.flags And DBA_DF.AUTO_CREATE_CHILD) > 0 Then
                 For j = 0 To curDoc.columnCount - 1
                     If (curDoc.columns(j).flags And 256) > 0 Then
                         curDoc.columns(j).prefix = dlg.childPrefix
