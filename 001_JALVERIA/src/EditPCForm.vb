@@ -180,8 +180,8 @@ Public Class EditPCForm
         Dim i As Integer
         ' Only the first column with bit 256 is cleared, and its prefix is emptied.
         For i = 0 To cTable.columnCount - 1
-            If cTable.columns(i).flags And 256 Then
-                cTable.columns(i).flags -= 256
+            If cTable.columns(i).flags And DBA_FieldFlags.FF_CHILD Then
+                cTable.columns(i).flags -= DBA_FieldFlags.FF_CHILD
                 cTable.columns(i).prefix = ""
                 Exit For
             End If
@@ -259,7 +259,7 @@ Public Class EditPCForm
         ' The prefix comes from the first parent column with bit 256. Only tables whose names
         ' start with it, ignoring case, are offered.
         For i = 0 To pTable.columnCount - 1
-            If pTable.columns(i).flags And 256 Then
+            If pTable.columns(i).flags And DBA_FieldFlags.FF_CHILD Then
                 prefix = pTable.columns(i).prefix
                 Exit For
             End If
@@ -327,7 +327,7 @@ Public Class EditPCForm
         Dim prefix As String = ""
         Dim i As Integer
         For i = 0 To pTable.columnCount - 1
-            If pTable.columns(i).flags And 256 Then
+            If pTable.columns(i).flags And DBA_FieldFlags.FF_CHILD Then
                 prefix = pTable.columns(i).prefix
                 Exit For
             End If
@@ -406,7 +406,7 @@ Public Class EditPCForm
         Dim X As Integer = 0
 
         For j = 0 To i_Parent.columnCount - 1
-            If (i_Parent.columns(j).flags And 256) <= 0 Then
+            If (i_Parent.columns(j).flags And DBA_FieldFlags.FF_CHILD) <= 0 Then
                 i_Child.columns(X) = i_Parent.columns(j).Copy()
                 X = X + 1
             End If

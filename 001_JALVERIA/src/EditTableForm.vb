@@ -309,10 +309,10 @@ Public Class EditTableForm
                 tRow.SetCellValue("Indexed", .indexed)
                 ' Column flag bits: 1 System, 2 Hidden, 4 Required, 8 Use Min Max, 256 child
                 ' identifier.
-                tRow.SetCellValue("Required", (.flags And 4) > 0)
-                tRow.SetCellValue("Hidden", (.flags And 2) > 0)
-                tRow.SetCellValue("System", (.flags And 1) > 0)
-                tRow.SetCellValue("Use Min Max", (.flags And 8) > 0)
+                tRow.SetCellValue("Required", (.flags And DBA_FieldFlags.FF_REQUIRED) > 0)
+                tRow.SetCellValue("Hidden", (.flags And DBA_FieldFlags.FF_HIDDEN) > 0)
+                tRow.SetCellValue("System", (.flags And DBA_FieldFlags.FF_SYSTEM) > 0)
+                tRow.SetCellValue("Use Min Max", (.flags And DBA_FieldFlags.FF_USE_MINMAX) > 0)
                 If .fieldType = DBA_FT.FT_FLOATING_POINT Then
                     tRow.SetCellValue("Min", .dmin)
                     tRow.SetCellValue("Max", .dmax)
@@ -321,7 +321,7 @@ Public Class EditTableForm
                     tRow.SetCellValue("Max", .max)
                 End If
                 tRow.SetCellValue("Comment", .comment)
-                tRow.SetCellValue("ChildID", (.flags And 256) <> 0)
+                tRow.SetCellValue("ChildID", (.flags And DBA_FieldFlags.FF_CHILD) <> 0)
             End With
         Next
     End Sub
@@ -361,20 +361,20 @@ Public Class EditTableForm
 
                     .flags = 0
                     If CBool(tRow.Cells("System").Value) Then
-                        .flags += 1
+                        .flags += DBA_FieldFlags.FF_SYSTEM
                     End If
                     If CBool(tRow.Cells("Hidden").Value) Then
-                        .flags += 2
+                        .flags += DBA_FieldFlags.FF_HIDDEN
                     End If
                     If CBool(tRow.Cells("Required").Value) Then
-                        .flags += 4
+                        .flags += DBA_FieldFlags.FF_REQUIRED
                     End If
                     If CBool(tRow.Cells("Use Min Max").Value) Then
-                        .flags += 8
+                        .flags += DBA_FieldFlags.FF_USE_MINMAX
                     End If
 
                     If CBool(tRow.Cells("ChildID").Value) Then
-                        .flags += 256
+                        .flags += DBA_FieldFlags.FF_CHILD
                     End If
 
                 End With
@@ -462,7 +462,7 @@ Public Class EditTableForm
         Dim i As Integer
         ' If several columns carry flag 256, the last one's prefix wins.
         For i = 0 To curDoc.columnCount - 1
-            If (curDoc.columns(i).flags And 256) <> 0 Then
+            If (curDoc.columns(i).flags And DBA_FieldFlags.FF_CHILD) <> 0 Then
                 childPrefix = curDoc.columns(i).prefix
             End If
         Next
@@ -515,21 +515,21 @@ Public Class EditTableForm
                         .indexLen = 0
                     End If
                     If CBool(tRow.GetCellValue("Required")) Then
-                        .flags += 4
+                        .flags += DBA_FieldFlags.FF_REQUIRED
                     End If
                     If CBool(tRow.GetCellValue("Hidden")) Then
-                        .flags += 2
+                        .flags += DBA_FieldFlags.FF_HIDDEN
                     End If
                     If CBool(tRow.GetCellValue("System")) Then
-                        .flags += 1
+                        .flags += DBA_FieldFlags.FF_SYSTEM
                     End If
                     If CBool(tRow.GetCellValue("Use Min Max")) Then
-                        .flags += 8
+                        .flags += DBA_FieldFlags.FF_USE_MINMAX
                     End If
                     ' Only the child-identifier column carries childPrefix; the prefix is cleared
                     ' on every other column.
                     If CBool(tRow.GetCellValue("ChildID")) Then
-                        .flags += 256
+                        .flags += DBA_FieldFlags.FF_CHILD
                         .prefix = childPrefix
                     Else
                         .prefix = ""
@@ -672,7 +672,7 @@ Public Class EditTableForm
             ' the prefix is kept only in childPrefix, which UpdateDocument applies at save.
             If (curDoc.flags And DBA_DF.AUTO_CREATE_CHILD) > 0 Then
                 For j = 0 To curDoc.columnCount - 1
-                    If (curDoc.columns(j).flags And 256) > 0 Then
+                    If (curDoc.columns(j).flags And DBA_FieldFlags.FF_CHILD) > 0 Then
                         curDoc.columns(j).prefix = dlg.childPrefix
                         Exit For
                     End If
