@@ -34,11 +34,11 @@ Partial Public Class DbTableAboutBox
         Me.Close()
     End Sub
 
-    Private Sub DbLinkAboutBox_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub DbTableAboutBox_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
     End Sub
 
-    Private Sub DbLinkAboutBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub DbTableAboutBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
     End Sub
 End Class

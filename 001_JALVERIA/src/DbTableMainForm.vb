@@ -415,7 +415,7 @@ Public Class DbTableMainForm
 
     End Function
 
-    Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub DbTableMainForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         UIFactory.Instance.AddForm(Me)
 
         LoadDisplayLayout()
@@ -583,8 +583,8 @@ Public Class DbTableMainForm
             Loop Until connected
         End If
 
-        ' The server is saved only after a successful connect, so the lookup in Form1_Shown finds
-        ' it on the next start.
+        ' The server is saved only after a successful connect, so the lookup in
+        ' DbTableMainForm_Shown finds it on the next start.
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Name", ServerForm.serverName)
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Port", ServerForm.serverPort.ToString)
 
@@ -637,7 +637,7 @@ Public Class DbTableMainForm
 
     End Sub
 
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub DbTableMainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The layout is saved before logging off. Logoff errors are swallowed so they never stop
         ' the form from closing.
         SaveDisplayLayout()

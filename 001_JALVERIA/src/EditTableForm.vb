@@ -389,7 +389,7 @@ Public Class EditTableForm
 
 #Region "Form Events"
 
-    Private Sub UltraGrid1_InitializeLayout(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles ugTable.InitializeLayout
+    Private Sub ugTable_InitializeLayout(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles ugTable.InitializeLayout
         ' The guard avoids adding the key twice if the layout is initialised again. The Field Type
         ' column stores the integer and shows the localised name.
         If Not (e.Layout.ValueLists.Exists("FTValueList")) Then
@@ -473,7 +473,7 @@ Public Class EditTableForm
 #End Region 'EventHandlers
 
 #Region "UtilityFunctions"
-    Private Sub UltraGrid1_AfterRowInsert(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles ugTable.AfterRowInsert
+    Private Sub ugTable_AfterRowInsert(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles ugTable.AfterRowInsert
 
     End Sub
 
@@ -726,7 +726,7 @@ Public Class EditTableForm
 
 #Region "Methods"
 
-    Private Sub UltraGrid1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ugTable.KeyUp
+    Private Sub ugTable_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ugTable.KeyUp
         If e Is Nothing Then
             Exit Sub
         End If
@@ -760,7 +760,7 @@ Public Class EditTableForm
         End If
     End Sub
 
-    Private Sub UltraGrid1_CellChange(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles ugTable.CellChange
+    Private Sub ugTable_CellChange(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles ugTable.CellChange
         Dim i As Integer
         dirty = True
         ' Unticks ChildID on every other row, so at most one row is marked while editing.
@@ -815,7 +815,7 @@ Public Class EditTableForm
         ugTable.ResumeLayout()
     End Sub
 
-    Private Sub UltraGrid1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ugTable.KeyPress
+    Private Sub ugTable_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ugTable.KeyPress
         If e.KeyChar = vbTab Then
             ' With a row but no cell active, Tab on the last row also adds a field.
             If ugTable.ActiveCell Is Nothing Then
@@ -845,7 +845,7 @@ Public Class EditTableForm
         End If
     End Sub
 
-    Private Sub UltraGrid1_AfterCellUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles ugTable.AfterCellUpdate
+    Private Sub ugTable_AfterCellUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles ugTable.AfterCellUpdate
         If e.Cell.Column.Key = "Field Type" Then
             If IsStringType(CInt(e.Cell.Value)) Then
                 ' A string type with no length, or a length of 0, gets the default of 32, matching
@@ -863,13 +863,13 @@ Public Class EditTableForm
         End If
     End Sub
 
-    Private Sub UltraGrid1_AfterCellListCloseUp(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles ugTable.AfterCellListCloseUp
+    Private Sub ugTable_AfterCellListCloseUp(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles ugTable.AfterCellListCloseUp
         ' Commits the dropdown choice at once, so the Field Type handling in AfterCellUpdate runs
         ' without the user leaving the cell.
         ugTable.PerformAction(UltraWinGrid.UltraGridAction.CommitRow)
     End Sub
 
-    Private Sub UltraGrid1_BeforeEnterEditMode(ByVal sender As Object, ByVal e As CancelEventArgs) Handles ugTable.BeforeEnterEditMode
+    Private Sub ugTable_BeforeEnterEditMode(ByVal sender As Object, ByVal e As CancelEventArgs) Handles ugTable.BeforeEnterEditMode
 
     End Sub
 
