@@ -368,22 +368,22 @@ Public Class DbTableMainForm
     End Sub
 
     Private Function ArchiveLogon(ByVal sidStr As String) As Boolean
-        Dim permission As Int32
+        Dim failReason As Int32
         Dim ret As Integer
 
         If sidStr = "" Then
-            ret = myArchive.DbCSLogon("administrator", "administrator", permission)
+            ret = myArchive.DbCSLogon("administrator", "administrator", failReason)
         Else
             ret = myArchive.DbCSSIDLogon(sidStr)
-            permission = 0
-            ' A SID logon that returns 0 falls back to the fixed administrator logon. permission
+            failReason = 0
+            ' A SID logon that returns 0 falls back to the fixed administrator logon. failReason
             ' is reset first so the check below never reads a stale value.
             If ret = 0 Then
-                ret = myArchive.DbCSLogon("administrator", "administrator", permission)
+                ret = myArchive.DbCSLogon("administrator", "administrator", failReason)
             End If
 
         End If
-        If permission = 4 Then
+        If failReason = 4 Then
             'Archive is not initialised
             If MsgBox(MessageFactory.GetString("DBTABLE_NEW_ARCHIVE", "This looks like a new archive. Do you wish to initialise it?"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 'user says initialise, so do it
@@ -551,8 +551,8 @@ Public Class DbTableMainForm
     Private Function ChangeArchiveServer() As Boolean
         Dim ServerForm As ArchiveServerDetailsForm
         Dim connected As Boolean
-        Dim oldServerName As String = ""
-        Dim oldServerPort As String = ""
+        Dim newServerName As String = ""
+        Dim newServerPort As String = ""
         connected = False
 
 
@@ -588,8 +588,8 @@ Public Class DbTableMainForm
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Name", ServerForm.serverName)
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Port", ServerForm.serverPort.ToString)
 
-        oldServerName = ServerForm.serverName
-        oldServerPort = CStr(ServerForm.serverPort)
+        newServerName = ServerForm.serverName
+        newServerPort = CStr(ServerForm.serverPort)
         Return ArchiveLogon(SIDStr)
 
     End Function

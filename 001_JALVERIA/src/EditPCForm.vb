@@ -54,7 +54,7 @@ Public Class EditPCForm
         For i = 0 To myArchive.tableCount - 1
             If (myArchive.tables(i).flags And DBA_DF.CHILD) Then
                 If GetParentPos(myArchive.tables(i).flags) = pTablePos Then
-                    Dim X As Integer = 0
+                    Dim matchCount As Integer = 0
                     Dim cTable As rowFormatStruct = myArchive.tables(i)
                     Dim j, k As Integer
                     ' Counts the child columns whose name matches any parent column, ignoring
@@ -63,13 +63,13 @@ Public Class EditPCForm
                     For j = 0 To cTable.columnCount - 1
                         For k = 0 To pTable.columnCount - 1
                             If pTable.columns(k).name.Equals(cTable.columns(j).name, StringComparison.CurrentCultureIgnoreCase) Then
-                                X += 1
+                                matchCount += 1
                                 Exit For
                             End If
                         Next
                     Next
                     Dim newItem As Infragistics.Win.UltraWinListView.UltraListViewItem = lvChildren.Items.Add(cTable.name, cTable.name)
-                    newItem.SubItems("Matches").Value = X
+                    newItem.SubItems("Matches").Value = matchCount
                 End If
             End If
         Next
@@ -363,8 +363,8 @@ Public Class EditPCForm
         myArchive.GetDocumentCache()
 
         ' from here down do child parent part
-        Dim i_Parent As rowFormatStruct = Nothing
-        Dim i_Child As rowFormatStruct = Nothing
+        Dim parentDoc As rowFormatStruct = Nothing
+        Dim childDoc As rowFormatStruct = Nothing
         Dim j As Integer
 
         pTable = myArchive.tables(pTablePos)
@@ -373,46 +373,46 @@ Public Class EditPCForm
         ' the position stored in the child's flags in step with the reloaded list.
         For j = 0 To myArchive.tableCount - 1
             If myArchive.tables(j).name = tableParent Then
-                i_Parent = myArchive.tables(j)
+                parentDoc = myArchive.tables(j)
                 pTablePos = j
             End If
             If myArchive.tables(j).name = newChild Then
-                i_Child = myArchive.tables(j)
+                childDoc = myArchive.tables(j)
             End If
         Next
 
-        If i_Parent Is Nothing Then
+        If parentDoc Is Nothing Then
             MsgBox(String.Format(MessageFactory.GetString("DBTABLE_ERR_CANNOT_FIND_SOURCE", "Cannot find source table {0}"), tableParent))
             Exit Sub
         End If
 
-        If i_Child Is Nothing Then
+        If childDoc Is Nothing Then
             MsgBox(String.Format(MessageFactory.GetString("DBTABLE_ERR_CANNOT_FIND_DEST", "Cannot find new table {0}"), newChild))
             Exit Sub
         End If
 
-        i_Child.flags = (i_Parent.flags And 65535) - DBA_DF.PARENT + DBA_DF.CHILD
+        childDoc.flags = (parentDoc.flags And 65535) - DBA_DF.PARENT + DBA_DF.CHILD
 
-        If i_Child.flags And DBA_DF.AUTO_CREATE_CHILD Then
-            i_Child.flags = i_Child.flags - DBA_DF.AUTO_CREATE_CHILD
+        If childDoc.flags And DBA_DF.AUTO_CREATE_CHILD Then
+            childDoc.flags = childDoc.flags - DBA_DF.AUTO_CREATE_CHILD
         End If
 
-        i_Child.flags = i_Child.flags + (pTablePos * 65536)
+        childDoc.flags = childDoc.flags + (pTablePos * 65536)
 
         ' The size assumes exactly one parent column has bit 256. That column is the one not
         ' copied to the child.
-        i_Child.columnCount = i_Parent.columnCount - 1
-        ReDim i_Child.columns(i_Child.columnCount - 1)
-        Dim X As Integer = 0
+        childDoc.columnCount = parentDoc.columnCount - 1
+        ReDim childDoc.columns(childDoc.columnCount - 1)
+        Dim childIndex As Integer = 0
 
-        For j = 0 To i_Parent.columnCount - 1
-            If (i_Parent.columns(j).flags And DBA_FieldFlags.FF_CHILD) <= 0 Then
-                i_Child.columns(X) = i_Parent.columns(j).Copy()
-                X = X + 1
+        For j = 0 To parentDoc.columnCount - 1
+            If (parentDoc.columns(j).flags And DBA_FieldFlags.FF_CHILD) <= 0 Then
+                childDoc.columns(childIndex) = parentDoc.columns(j).Copy()
+                childIndex = childIndex + 1
             End If
         Next
         myArchive.DbCSLockArchive()
-        myArchive.DbCSUpdateDocument(i_Child)
+        myArchive.DbCSUpdateDocument(childDoc)
         myArchive.DbCSUnlockArchive()
         myArchive.GetDocumentCache()
 
