@@ -12,11 +12,8 @@ Public Class DbTableMainForm
     Dim serverPort As String
 
     Private Sub UpdateServerStatusBar()
-        Dim serverEnv As String
-
-        serverEnv = myArchive.DbCSGetServerEnv()
         ' The status text reads as "env : name(port)".
-        UltraStatusBar1.Text = serverEnv & " : " & _
+        UltraStatusBar1.Text = myArchive.DbCSGetServerEnv() & " : " & _
                                myArchive.GetServerName() & _
                                 "(" & myArchive.GetServerPort().ToString & ")"
     End Sub

@@ -252,7 +252,6 @@ Public Class EditPCForm
         Dim selectTableF As SelectTableForm = New SelectTableForm
 
         Dim cHDR As rowFormatStruct
-        Dim pHDR As rowFormatStruct
         Dim i As Integer
         Dim prefix As String = ""
 
@@ -284,15 +283,13 @@ Public Class EditPCForm
 
         If selectTableF.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
 
-        pHDR = pTable
-
         cHDR = myArchive.FindTable(selectTableF.selectedTable)
         If cHDR Is Nothing Then Exit Sub
 
         ' Takes the parent's low 16 bits, clears bit 128, sets the child bit 256, then clears 512
         ' and adds the parent position. With parent flags 128 and position 3 the result is 256 + 3
         ' * 65536 = 196864.
-        cHDR.flags = (pHDR.flags And 65535) - DBA_DF.PARENT + DBA_DF.CHILD
+        cHDR.flags = (pTable.flags And 65535) - DBA_DF.PARENT + DBA_DF.CHILD
 
         If cHDR.flags And DBA_DF.AUTO_CREATE_CHILD Then
             cHDR.flags = cHDR.flags - DBA_DF.AUTO_CREATE_CHILD
