@@ -679,7 +679,7 @@ Public Class DbArchive
             Try
                 res = result.Substring(i + 15, 4)
                 If res = "1 (0" Then
-                    id = 1
+                    id = DbCS_CONNECT
                 Else
                     id = CInt(res)
                 End If
@@ -694,7 +694,7 @@ Public Class DbArchive
             Try
                 res = result.Substring(i + 15, 4)
                 If res = "1 (0" Then
-                    id = 1
+                    id = DbCS_CONNECT
                 Else
                     id = CInt(res)
                 End If
@@ -926,7 +926,7 @@ Public Class DbArchive
 
         If curCon.Connected Then
             Dim tSrvVer, tsrvKey As Integer
-            If DbCSServerDataMessage(1, Nothing, tSrvVer, tsrvKey) Then
+            If DbCSServerDataMessage(DbCS_CONNECT, Nothing, tSrvVer, tsrvKey) Then
                 DbCSCloseSocket()
                 curCon = Nothing
                 Return Nothing
@@ -1509,14 +1509,14 @@ retry:
     End Function
 
     Public Function DbCSGetLog(localName As String) As Integer
-        If (DbCSStartRequestL(3048, 1)) Then
+        If (DbCSStartRequestL(DbCS_A_TAGS_GET_LOG, 1)) Then
             Return -1
         End If
         If (DbCSReceiveMessage(msgID, msgLen)) Then
             Return -1
         End If
 
-        If msgID = 2 Then
+        If msgID = DbCS_ACKNOWLEDGE Then
             Dim icsFileLen As Integer
             icsFileLen = msgLen
 
@@ -1581,7 +1581,7 @@ retry:
             Try
                 posStr = ee.msg.Substring(i + 15, 4)
                 If posStr = "1 (0" Then
-                    ee.msgID = 1
+                    ee.msgID = DbCS_CONNECT
                     Return True
                 End If
                 ee.msgID = CInt(posStr)
@@ -1596,7 +1596,7 @@ retry:
                 Try
                     posStr = ee.msg.Substring(i + 15, 4)
                     If posStr = "1 (0" Then
-                        ee.msgID = 1
+                        ee.msgID = DbCS_CONNECT
                         Return True
                     End If
                     ee.msgID = CInt(posStr)
@@ -1697,7 +1697,7 @@ retry:
         End If
         Dim pos As Integer, i As Integer, npos As Integer
         For pos = start To ed Step dir
-            If (logFile(pos).msgID = 1) Then
+            If (logFile(pos).msgID = DbCS_CONNECT) Then
                 If Not filterStandardMessages Then
                     res = res + logFile(pos).ETime.ToString + " : " + TranslateMessage(logFile(pos).msg) + vbNewLine
                 End If
@@ -2283,7 +2283,7 @@ ReadError:
 #Region "DbInitialiseArchive"
 
     Public Function DbCSInitialiseArchive() As Integer
-        If DbCSStartRequestL(3029, 0) Then
+        If DbCSStartRequestL(DbCS_A_TAGS_INITIALISE_ARCHIVE, 0) Then
             Return -1
         End If
 
@@ -2473,7 +2473,7 @@ ReadError:
         icsFile = ReadFileIntoBuffer(localName, icsFileLen)
         If icsFileLen < 1 Then Return -1
 
-        If (DbCSStartRequestL(3044, Len(IEName) + 1) < 0) Then Return -1
+        If (DbCSStartRequestL(DbCS_A_TAGS_PUT_TO_IE, Len(IEName) + 1) < 0) Then Return -1
 
         DbCSSendData(IEName)
         DbCSSendInt(1)
@@ -2915,7 +2915,7 @@ ReadError:
         End If
         ' Start, send buf, receive
         Dim res As Integer
-        res = DbCSStartRequestL(3062, 1)
+        res = DbCSStartRequestL(DbCS_A_TAGS_UNIVERSAL_ADD_DOCUMENT, 1)
         If res <> 0 Then
             failReason = "Error sending command to server"
             Return -1

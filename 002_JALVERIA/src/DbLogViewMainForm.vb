@@ -243,7 +243,7 @@ Public Class DbLogViewMainForm
             ' This hides entries with msgID 1, and requests whose very next slot is a finish
             ' entry. The last slot read has no next slot to check, so it is kept.
             If hideLogs And ev.msgID > 0 Then
-                If ev.msgID = 1 Then Continue For
+                If ev.msgID = DbCS_CONNECT Then Continue For
                 If i < (myArchive.logHeader.maxSlots - 2) Then
                     If myArchive.logFile(i + 1).msgEnd Then
                         Continue For
