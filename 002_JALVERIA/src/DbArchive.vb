@@ -1170,7 +1170,7 @@ retry:
             tables(tablePos).columns(i).max = BitConverter.ToInt32(buf, offset + 4)
             tables(tablePos).columns(i).dmin = BitConverter.ToDouble(buf, offset + 8)
             tables(tablePos).columns(i).dmax = BitConverter.ToDouble(buf, offset + 16)
-            If (tables(tablePos).columns(i).flags And &H100) <> 0 Then
+            If (tables(tablePos).columns(i).flags And DBA_FieldFlags.FF_CHILD) <> 0 Then
                 tables(tablePos).columns(i).prefix = ByteToString(buf, offset + 24)
             Else
                 tables(tablePos).columns(i).prefix = ""
@@ -1813,23 +1813,23 @@ retry:
         rfs.columns(0).name = "ARCH_USER"
         rfs.columns(0).displayName = "Deposited By"
         rfs.columns(0).comment = ""
-        rfs.columns(0).fieldType = 9
+        rfs.columns(0).fieldType = DBA_FT.FT_STRING
         rfs.columns(0).maxLen = 32
         rfs.columns(0).size = 36
-        rfs.columns(0).flags = 1
+        rfs.columns(0).flags = DBA_FieldFlags.FF_SYSTEM
 
         rfs.columns(1) = New colFormatStruct
         rfs.columns(1).name = "ARCH_DATE"
         rfs.columns(1).displayName = "Archive Date"
-        rfs.columns(1).fieldType = 10
+        rfs.columns(1).fieldType = DBA_FT.FT_DATE
         rfs.columns(1).size = 4
-        rfs.columns(1).flags = 1
+        rfs.columns(1).flags = DBA_FieldFlags.FF_SYSTEM
         rfs.columns(1).comment = ""
 
         rfs.columns(2) = New colFormatStruct
         rfs.columns(2).name = "BLOB"
         rfs.columns(2).displayName = "Image Pointer"
-        rfs.columns(2).fieldType = 12
+        rfs.columns(2).fieldType = DBA_FT.FT_BLOB
         rfs.columns(2).size = 4
         rfs.columns(2).flags = 3
         rfs.columns(2).comment = ""
@@ -1957,19 +1957,19 @@ retry:
             col = doc.columns(i)
             col.offset = pos
             Select Case (col.fieldType)
-                Case 9, 14
+                Case DBA_FT.FT_STRING, DBA_FT.FT_ASCII
                     col.size = col.maxLen + 1
                     If (col.size And &H3) Then
                         col.size = (col.size Or &H3) + 1
                     End If
                     col.indexLen = col.size
 
-                Case 15
+                Case DBA_FT.FT_UTF8
                     col.size = (col.maxLen + 1) * 4
 
                     col.indexLen = col.size
 
-                Case 8
+                Case DBA_FT.FT_FLOATING_POINT
                     col.size = 8
                     col.indexLen = 8
                     col.maxLen = 8
@@ -2629,33 +2629,33 @@ ReadError:
 
         typeName = typeName.ToUpper
 
-        If typeName.Equals("PCL") Then Return 1
-        If typeName.Equals("TIF") Then Return 2
-        If typeName.Equals("DL") Then Return 255
-        If typeName.Equals("TXT") Then Return 3
-        If typeName.Equals("TEXT") Then Return 3
-        If typeName.Equals("FL") Then Return 256
-        If typeName.Equals("FAX") Then Return 4
-        If typeName.Equals("PDF") Then Return 8
-        If typeName.Equals("HTML") Then Return 9
-        If typeName.Equals("XML") Then Return 10
-        If typeName.Equals("JPG") Then Return 11
-        If typeName.Equals("JL") Then Return 257
-        If typeName.Equals("CPCL") Then Return 12
+        If typeName.Equals("PCL") Then Return DBA_BT.BT_PCL
+        If typeName.Equals("TIF") Then Return DBA_BT.BT_TIF
+        If typeName.Equals("DL") Then Return DBA_BT.BT_DL
+        If typeName.Equals("TXT") Then Return DBA_BT.BT_TEXT
+        If typeName.Equals("TEXT") Then Return DBA_BT.BT_TEXT
+        If typeName.Equals("FL") Then Return DBA_BT.BT_FL
+        If typeName.Equals("FAX") Then Return DBA_BT.BT_FAX
+        If typeName.Equals("PDF") Then Return DBA_BT.BT_PDF
+        If typeName.Equals("HTML") Then Return DBA_BT.BT_HTML
+        If typeName.Equals("XML") Then Return DBA_BT.BT_XML
+        If typeName.Equals("JPG") Then Return DBA_BT.BT_JPG
+        If typeName.Equals("JL") Then Return DBA_BT.BT_JL
+        If typeName.Equals("CPCL") Then Return DBA_BT.BT_CPCL
 
-        If typeName.Equals(".PCL") Then Return 1
-        If typeName.Equals(".TIF") Then Return 2
-        If typeName.Equals(".DL") Then Return 255
-        If typeName.Equals(".TXT") Then Return 3
-        If typeName.Equals(".TEXT") Then Return 3
-        If typeName.Equals(".FL") Then Return 256
-        If typeName.Equals(".FAX") Then Return 4
-        If typeName.Equals(".PDF") Then Return 8
-        If typeName.Equals(".HTML") Then Return 9
-        If typeName.Equals(".XML") Then Return 10
-        If typeName.Equals(".JPG") Then Return 11
-        If typeName.Equals(".JL") Then Return 257
-        If typeName.Equals(".CPCL") Then Return 12
+        If typeName.Equals(".PCL") Then Return DBA_BT.BT_PCL
+        If typeName.Equals(".TIF") Then Return DBA_BT.BT_TIF
+        If typeName.Equals(".DL") Then Return DBA_BT.BT_DL
+        If typeName.Equals(".TXT") Then Return DBA_BT.BT_TEXT
+        If typeName.Equals(".TEXT") Then Return DBA_BT.BT_TEXT
+        If typeName.Equals(".FL") Then Return DBA_BT.BT_FL
+        If typeName.Equals(".FAX") Then Return DBA_BT.BT_FAX
+        If typeName.Equals(".PDF") Then Return DBA_BT.BT_PDF
+        If typeName.Equals(".HTML") Then Return DBA_BT.BT_HTML
+        If typeName.Equals(".XML") Then Return DBA_BT.BT_XML
+        If typeName.Equals(".JPG") Then Return DBA_BT.BT_JPG
+        If typeName.Equals(".JL") Then Return DBA_BT.BT_JL
+        If typeName.Equals(".CPCL") Then Return DBA_BT.BT_CPCL
 
         Return 0
     End Function
@@ -2708,7 +2708,7 @@ ReadError:
             If BLOBAsHandle Then
                 BLOBSizes(0) = BLOBCount
                 BLOBCount = 1
-                msgInfo = msgInfo + 4
+                msgInfo = msgInfo + DBA_UAD.UAD_BLOB_AS_HANDLE
             Else
                 Try
                     BLOBSizes(0) = CInt(My.Computer.FileSystem.GetFileInfo(BLOBFileNames(0)).Length)
@@ -2716,11 +2716,11 @@ ReadError:
                     failReason = "Error getting file size of BLOB " + BLOBFileNames(0)
                     Return -1
                 End Try
-                msgInfo = msgInfo + 2
+                msgInfo = msgInfo + DBA_UAD.UAD_BLOB_AS_FILES
             End If
 
         ElseIf BLOBCount > 1 Then
-            msgInfo = msgInfo + 2
+            msgInfo = msgInfo + DBA_UAD.UAD_BLOB_AS_FILES
             For i = 0 To BLOBCount - 1
                 Try
                     BLOBSizes(i) = CInt(My.Computer.FileSystem.GetFileInfo(BLOBFileNames(i)).Length)
@@ -2734,7 +2734,7 @@ ReadError:
 
         ' Calc expected size of message.
         location = 0
-        If (msgInfo And 2) > 0 Then
+        If (msgInfo And DBA_UAD.UAD_BLOB_AS_FILES) > 0 Then
             For i = 0 To BLOBCount - 1
                 If BLOBSizes(i) < 1 Then
                     failReason = "0 byte file, or error getting file size of BLOB " + BLOBFileNames(i)
@@ -2748,12 +2748,12 @@ ReadError:
         End If
 
         If (Not String.IsNullOrEmpty(FTSFileName)) Then
-            msgInfo = msgInfo + 8
+            msgInfo = msgInfo + DBA_UAD.UAD_FTS_AS_FILE
         End If
         If (Not String.IsNullOrEmpty(tagFileName)) Then
-            msgInfo = msgInfo + 1
+            msgInfo = msgInfo + DBA_UAD.UAD_HAS_TAG_FILE
         End If
-        If (msgInfo And 1) > 0 Then
+        If (msgInfo And DBA_UAD.UAD_HAS_TAG_FILE) > 0 Then
             Try
                 tagSize = CInt(My.Computer.FileSystem.GetFileInfo(tagFileName).Length)
             Catch ex As Exception
@@ -2764,7 +2764,7 @@ ReadError:
 
         End If
 
-        If (msgInfo And 8) > 0 Then
+        If (msgInfo And DBA_UAD.UAD_FTS_AS_FILE) > 0 Then
 
             Try
                 FTSFileSize = CInt(My.Computer.FileSystem.GetFileInfo(FTSFileName).Length)
@@ -2775,15 +2775,15 @@ ReadError:
             location = location + FTSFileSize
 
         End If
-        If (msgInfo And 2) > 0 Or (msgInfo And 4) > 0 Then
+        If (msgInfo And DBA_UAD.UAD_BLOB_AS_FILES) > 0 Or (msgInfo And DBA_UAD.UAD_BLOB_AS_HANDLE) > 0 Then
 
             location = location + 4 * BLOBCount + 8
 
         End If
-        If ((msgInfo And 8) > 0) Then
+        If ((msgInfo And DBA_UAD.UAD_FTS_AS_FILE) > 0) Then
             location = location + 4
         End If
-        If ((msgInfo And 1) > 0) Then
+        If ((msgInfo And DBA_UAD.UAD_HAS_TAG_FILE) > 0) Then
             location = location + 4
         End If
         If location = 0 Then
@@ -2852,7 +2852,7 @@ ReadError:
         System.Buffer.BlockCopy(BitConverter.GetBytes(iFlags), 0, buf, location, 4)
         location = location + 4
 
-        If (msgInfo And 2) > 0 Then
+        If (msgInfo And DBA_UAD.UAD_BLOB_AS_FILES) > 0 Then
 
             System.Buffer.BlockCopy(BitConverter.GetBytes(BLOBCount), 0, buf, location, 4)
             location = location + 4
@@ -2863,22 +2863,22 @@ ReadError:
                 System.Buffer.BlockCopy(BitConverter.GetBytes(BLOBSizes(i)), 0, buf, location, 4)
                 location = location + 4
             Next
-        ElseIf (msgInfo And 4) Then
+        ElseIf (msgInfo And DBA_UAD.UAD_BLOB_AS_HANDLE) Then
             System.Buffer.BlockCopy(BitConverter.GetBytes(BLOBSizes(0)), 0, buf, location, 4)
             location = location + 4
         End If
 
-        If (msgInfo And 8) > 0 Then
+        If (msgInfo And DBA_UAD.UAD_FTS_AS_FILE) > 0 Then
             System.Buffer.BlockCopy(BitConverter.GetBytes(FTSFileSize), 0, buf, location, 4)
             location = location + 4
 
         End If
-        If (msgInfo And 1) > 0 Then
+        If (msgInfo And DBA_UAD.UAD_HAS_TAG_FILE) > 0 Then
             System.Buffer.BlockCopy(BitConverter.GetBytes(tagSize), 0, buf, location, 4)
             location = location + 4
 
         End If
-        If (msgInfo And 2) > 0 Then
+        If (msgInfo And DBA_UAD.UAD_BLOB_AS_FILES) > 0 Then
             For i = 0 To BLOBCount - 1
                 If QReadFileIntoBuffer(BLOBFileNames(i), buf, location) <> BLOBSizes(i) Then
                     failReason = "File read into buffer not match size expected for BLOB " + BLOBFileNames(i)
@@ -2891,7 +2891,7 @@ ReadError:
             Next
         End If
 
-        If (msgInfo And 8) > 0 Then
+        If (msgInfo And DBA_UAD.UAD_FTS_AS_FILE) > 0 Then
             If QReadFileIntoBuffer(FTSFileName, buf, location) <> FTSFileSize Then
                 failReason = "File read into buffer not match size expected for FTS file " + FTSFileName
                 Return -1
@@ -2904,7 +2904,7 @@ ReadError:
 
         End If
 
-        If (msgInfo And 1) > 0 Then
+        If (msgInfo And DBA_UAD.UAD_HAS_TAG_FILE) > 0 Then
             If QReadFileIntoBuffer(tagFileName, buf, location) <> tagSize Then
                 failReason = "File read into buffer not match size expected for tag file " + tagFileName
                 Return -1
