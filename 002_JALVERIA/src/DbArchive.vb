@@ -75,11 +75,11 @@ Public Class DbArchive
     End Function
 
     Public Shared Function ConvDate(ttDate As UInt32) As Date
-        Dim nanoSec As Int64 = ttDate
-        Dim nanoSec2 As Int64 = 10000000 * nanoSec
-        nanoSec2 = nanoSec2 + 116444736000000000
+        Dim unixSeconds As Int64 = ttDate
+        Dim fileTime As Int64 = 10000000 * unixSeconds
+        fileTime = fileTime + 116444736000000000
 
-        Return Date.FromFileTimeUtc(nanoSec2)
+        Return Date.FromFileTimeUtc(fileTime)
     End Function
 
     Public Function ByteToString(ByRef buf() As Byte, startVal As Integer) As String
@@ -1037,9 +1037,9 @@ retry:
 
         If DbCSGetInt(failReason) Then Return 0
 
-        Dim tCUID As Integer
+        Dim tMsgID As Integer
         Dim tMsgLen As Integer
-        If (DbCSReceiveMessage(tCUID, tMsgLen)) Then
+        If (DbCSReceiveMessage(tMsgID, tMsgLen)) Then
             Return 0
         End If
 
@@ -1517,12 +1517,12 @@ retry:
         End If
 
         If msgID = DbCS_ACKNOWLEDGE Then
-            Dim icsFileLen As Integer
-            icsFileLen = msgLen
+            Dim fileDataLen As Integer
+            fileDataLen = msgLen
 
-            Dim icsFile() As Byte
-            icsFile = Me.DbCSGetFileDataIntoBuffer(icsFileLen, True, &HA791)
-            Return CreateFileFromBuffer(localName, icsFile, icsFileLen)
+            Dim fileData() As Byte
+            fileData = Me.DbCSGetFileDataIntoBuffer(fileDataLen, True, &HA791)
+            Return CreateFileFromBuffer(localName, fileData, fileDataLen)
         Else
             If msgID = DbCS_A_PERMISSION_DENIED Then Return -2
             Return -1
@@ -1556,7 +1556,7 @@ retry:
     Public Function ReadELogEntry(fs As FileStream, ByRef eh As EHeader, ByRef ee As EEntry, n As Integer) As Boolean
         Dim buf(1024) As Byte
         Dim i As Integer
-        Dim posStr As String
+        Dim idStr As String
 
         If n < 1 Then Return False
         If n >= eh.maxSlots Then Return False
@@ -1579,12 +1579,12 @@ retry:
         i = ee.msg.IndexOf("Got message ID:")
         If (i >= 0) Then
             Try
-                posStr = ee.msg.Substring(i + 15, 4)
-                If posStr = "1 (0" Then
+                idStr = ee.msg.Substring(i + 15, 4)
+                If idStr = "1 (0" Then
                     ee.msgID = DbCS_CONNECT
                     Return True
                 End If
-                ee.msgID = CInt(posStr)
+                ee.msgID = CInt(idStr)
             Catch
             End Try
             Return True
@@ -1594,12 +1594,12 @@ retry:
             i = ee.msg.IndexOf(" -- MessageID: ")
             If (i >= 0) Then
                 Try
-                    posStr = ee.msg.Substring(i + 15, 4)
-                    If posStr = "1 (0" Then
+                    idStr = ee.msg.Substring(i + 15, 4)
+                    If idStr = "1 (0" Then
                         ee.msgID = DbCS_CONNECT
                         Return True
                     End If
-                    ee.msgID = CInt(posStr)
+                    ee.msgID = CInt(idStr)
                 Catch
                 End Try
 
@@ -1608,11 +1608,11 @@ retry:
         ElseIf ee.msg.IndexOf("Finished processing message") >= 0 And ee.msg.IndexOf(" took approx ") >= 0 Then
             ee.msgEnd = True
             Try
-                Dim tmpInt As String
-                tmpInt = ee.msg.Substring(ee.msg.IndexOf(" took approx "))
-                tmpInt = tmpInt.Replace(" took approx ", "")
-                tmpInt = tmpInt.Replace("seconds", "")
-                ee.timeTaken = CInt(tmpInt)
+                Dim secondsStr As String
+                secondsStr = ee.msg.Substring(ee.msg.IndexOf(" took approx "))
+                secondsStr = secondsStr.Replace(" took approx ", "")
+                secondsStr = secondsStr.Replace("seconds", "")
+                ee.timeTaken = CInt(secondsStr)
             Catch ex As Exception
 
             End Try
@@ -2089,13 +2089,13 @@ retry:
         xw.WriteStartElement("DBARCHIVE")
         xw.WriteElementString("VERSION", "1")
 
-        Dim utc As Integer = 0
+        Dim userTC As Integer = 0
 
         For i = 0 To tableCount - 1
-            If (tables(i).name(0) <> "_") Then utc = utc + 1
+            If (tables(i).name(0) <> "_") Then userTC = userTC + 1
 
         Next
-        xw.WriteElementString("USER_TABLE_COUNT", utc)
+        xw.WriteElementString("USER_TABLE_COUNT", userTC)
 
         For i = 0 To tableCount - 1
             If tables(i).name(0) <> "_" Then WriteRFSToXMLFile(xw, tables(i))
@@ -2468,10 +2468,10 @@ ReadError:
     End Function
     Public Function DbCSPutToImportExport(IEName As String, localName As String) As Integer
         If (IEName = "" Or localName = "") Then Return -1
-        Dim icsFile() As Byte
-        Dim icsFileLen As Integer
-        icsFile = ReadFileIntoBuffer(localName, icsFileLen)
-        If icsFileLen < 1 Then Return -1
+        Dim fileData() As Byte
+        Dim fileDataLen As Integer
+        fileData = ReadFileIntoBuffer(localName, fileDataLen)
+        If fileDataLen < 1 Then Return -1
 
         If (DbCSStartRequestL(DbCS_A_TAGS_PUT_TO_IE, Len(IEName) + 1) < 0) Then Return -1
 
@@ -2486,10 +2486,10 @@ ReadError:
 
         DbCSSendInt(&H59)
 
-        CommsEncryptBuffer(icsFile, icsFileLen, &H59)
+        CommsEncryptBuffer(fileData, fileDataLen, &H59)
 
-        DbCSSendInt(icsFileLen)
-        DbCSSendData(icsFile, icsFileLen)
+        DbCSSendInt(fileDataLen)
+        DbCSSendData(fileData, fileDataLen)
         If (DbCSReceiveMessage(msgID, msgLen) < 0) Then Return -1
 
         DbCSCloseSocket()
@@ -2502,8 +2502,8 @@ ReadError:
 
 
     Public Function DbCSGetFromImportExport(IEName As String, localName As String)
-        Dim icsFileLen As Integer
-        Dim icsFile() As Byte
+        Dim fileDataLen As Integer
+        Dim fileData() As Byte
 
         If IEName = "" Or localName = "" Then Return -1
 
@@ -2517,10 +2517,10 @@ ReadError:
 
         If msgID = DbCS_ACKNOWLEDGE Then
 
-            icsFileLen = msgLen
+            fileDataLen = msgLen
 
-            icsFile = Me.DbCSGetFileDataIntoBuffer(icsFileLen, True, &HA791)
-            Return CreateFileFromBuffer(localName, icsFile, icsFileLen)
+            fileData = Me.DbCSGetFileDataIntoBuffer(fileDataLen, True, &HA791)
+            Return CreateFileFromBuffer(localName, fileData, fileDataLen)
         End If
         DbCSCloseSocket()
         If msgID = DbCS_A_PERMISSION_DENIED Then Return (-2)
@@ -2665,11 +2665,11 @@ ReadError:
             Dim newbuf As Byte() = File.ReadAllBytes(localName)
 
             System.Buffer.BlockCopy(newbuf, 0, buf, offset, newbuf.Length)
-            Dim cheat As Integer
+            Dim bytesRead As Integer
 
-            cheat = newbuf.Length
+            bytesRead = newbuf.Length
             newbuf = Nothing
-            Return cheat
+            Return bytesRead
         Catch ex As Exception
             Return -1
         End Try
@@ -2792,7 +2792,7 @@ ReadError:
         End If
         location = location + 12
         Dim len As Integer
-        Dim blobCountInt As Integer = 0, sz As Integer = 0
+        Dim headerFlags As Integer = 0, sz As Integer = 0
         If (Not String.IsNullOrEmpty(source)) Then
             len = source.Length + 1
             sz = CInt(len And 3)
@@ -2814,17 +2814,17 @@ ReadError:
             Return -1
         End Try
         If (String.IsNullOrEmpty(source)) Then
-            blobCountInt = 1
+            headerFlags = 1
         Else
-            blobCountInt = 2
+            headerFlags = 2
         End If
         location = 0
 
         If pgCount > 0 And docCount > 0 Then
-            blobCountInt = blobCountInt + 4
+            headerFlags = headerFlags + 4
         End If
-        blobCountInt = blobCountInt + disableServerDef
-        System.Buffer.BlockCopy(BitConverter.GetBytes(blobCountInt), 0, buf, location, 4)
+        headerFlags = headerFlags + disableServerDef
+        System.Buffer.BlockCopy(BitConverter.GetBytes(headerFlags), 0, buf, location, 4)
         location = location + 4
         If pgCount > 0 And docCount > 0 Then
             System.Buffer.BlockCopy(BitConverter.GetBytes(pgCount), 0, buf, location, 4)

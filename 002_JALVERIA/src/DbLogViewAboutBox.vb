@@ -12,15 +12,15 @@ Partial Public Class DbLogViewAboutBox
         Try
             UIFactory.Instance.AddForm(Me)
             ' Locate the logo in the current style folder.
-            Dim applicationTitle As String
+            Dim stylePath As String
             ' CreateSubKey opens the key and creates it under HKCU if it does not exist yet, so
             ' opening does not fail on a first run.
             Dim registryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\ElviRa\Style\")
-            applicationTitle = registryKey.GetValue("StylePath")
+            stylePath = registryKey.GetValue("StylePath")
             Dim style As String = registryKey.GetValue("Style")
             ' The logo path is StylePath\Style\MasterLogo.jpg.
-            applicationTitle = IO.Path.Combine(applicationTitle, style)
-            Me.pbLogo.Image = New Bitmap(IO.Path.Combine(applicationTitle, "MasterLogo.jpg"))
+            stylePath = IO.Path.Combine(stylePath, style)
+            Me.pbLogo.Image = New Bitmap(IO.Path.Combine(stylePath, "MasterLogo.jpg"))
             ' Initialize all of the text displayed on the About Box.
             Me.lblVersion.Text = String.Format(MessageFactory.GetString("DBLOGVIEW_VERSION", "Version {0}"), _
                                                GetType(DbLogViewAboutBox).Assembly.GetName.Version)

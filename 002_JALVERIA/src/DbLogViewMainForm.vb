@@ -97,15 +97,15 @@ Public Class DbLogViewMainForm
     End Sub
 
     Private Sub ConnectToArchive()
-        Dim i As Integer = 0
+        Dim port As Integer = 0
         ' Lookup order is FindServer, then this program's registry key, then the older VB settings
-        ' key, then the dialog. When FindServer gives a name, the port comes from i.
-        serverName = DbLExtension.FindServer("DbArchive", "Read", i)
+        ' key, then the dialog. When FindServer gives a name, it also sets port.
+        serverName = DbLExtension.FindServer("DbArchive", "Read", port)
         If serverName = "" Then
             serverName = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Name", "")
             serverPort = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Port", "31417")
         Else
-            serverPort = i.ToString
+            serverPort = port.ToString
         End If
         If serverName = "" Then
             serverName = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DbConsole\Server", "Name", "")
@@ -190,7 +190,7 @@ Public Class DbLogViewMainForm
     Private Sub UpdateDisplayFromLog()
         Dim row As Infragistics.Win.UltraWinDataSource.UltraDataRow
         Dim i As Integer, j As Integer, k As Integer, reqNum As Integer
-        Dim hideFinished As Boolean, showTranslate As Boolean, hideLogs As Boolean
+        Dim hideFinished As Boolean, showTranslate As Boolean, hideStandard As Boolean
         Dim text As Boolean, newestFirst As Boolean
         Dim ev As EEntry
 
@@ -204,7 +204,7 @@ Public Class DbLogViewMainForm
         state = CType(UltraToolbarsManager1.Tools("Translate Incoming Requests"), Infragistics.Win.UltraWinToolbars.StateButtonTool)
         showTranslate = state.Checked
         state = CType(UltraToolbarsManager1.Tools("Hide standard messages"), Infragistics.Win.UltraWinToolbars.StateButtonTool)
-        hideLogs = state.Checked
+        hideStandard = state.Checked
         state = CType(UltraToolbarsManager1.Tools("Text"), Infragistics.Win.UltraWinToolbars.StateButtonTool)
         text = state.Checked
         state = CType(UltraToolbarsManager1.Tools("NewestText"), Infragistics.Win.UltraWinToolbars.StateButtonTool)
@@ -212,7 +212,7 @@ Public Class DbLogViewMainForm
 
         Try
             If text Then
-                UltraTextEditor1.Text = myArchive.ConvertLogToString(newestFirst, hideLogs, showTranslate, hideFinished)
+                UltraTextEditor1.Text = myArchive.ConvertLogToString(newestFirst, hideStandard, showTranslate, hideFinished)
                 ' This puts the caret at the start, because FindText searches from SelectionStart.
                 UltraTextEditor1.Select(0, 0)
                 UltraTextEditor1.Visible = True
@@ -242,7 +242,7 @@ Public Class DbLogViewMainForm
             If hideFinished And ev.msgEnd Then Continue For
             ' This hides entries with msgID 1, and requests whose very next slot is a finish
             ' entry. The last slot read has no next slot to check, so it is kept.
-            If hideLogs And ev.msgID > 0 Then
+            If hideStandard And ev.msgID > 0 Then
                 If ev.msgID = DbCS_CONNECT Then Continue For
                 If i < (myArchive.logHeader.maxSlots - 2) Then
                     If myArchive.logFile(i + 1).msgEnd Then
@@ -323,7 +323,7 @@ Public Class DbLogViewMainForm
     End Sub
 
     Private Sub SaveTextFile()
-        Dim hideFinished As Boolean, showTranslate As Boolean, hideLogs As Boolean
+        Dim hideFinished As Boolean, showTranslate As Boolean, hideStandard As Boolean
         Dim newestFirst As Boolean
         Dim state As Infragistics.Win.UltraWinToolbars.StateButtonTool
         state = CType(UltraToolbarsManager1.Tools("Text"), Infragistics.Win.UltraWinToolbars.StateButtonTool)
@@ -345,11 +345,11 @@ Public Class DbLogViewMainForm
                 state = CType(UltraToolbarsManager1.Tools("Translate Incoming Requests"), Infragistics.Win.UltraWinToolbars.StateButtonTool)
                 showTranslate = state.Checked
                 state = CType(UltraToolbarsManager1.Tools("Hide standard messages"), Infragistics.Win.UltraWinToolbars.StateButtonTool)
-                hideLogs = state.Checked
+                hideStandard = state.Checked
                 state = CType(UltraToolbarsManager1.Tools("NewestText"), Infragistics.Win.UltraWinToolbars.StateButtonTool)
                 newestFirst = state.Checked
 
-                My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, myArchive.ConvertLogToString(newestFirst, hideLogs, showTranslate, hideFinished), False)
+                My.Computer.FileSystem.WriteAllText(SaveFileDialog1.FileName, myArchive.ConvertLogToString(newestFirst, hideStandard, showTranslate, hideFinished), False)
             End If
         Catch ex As Exception
             MsgBox(MessageFactory.GetString("DBLOGVIEW_ERR_FAILED_WRITE_FILE", "Failed to write file") & vbNewLine & ex.Message)
