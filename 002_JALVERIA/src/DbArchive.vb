@@ -103,9 +103,7 @@ Public Class DbArchive
     End Function
 
     Public Function CleanedByteToString(ByRef buf() As Byte, startVal As Integer) As String
-        Dim res As String
-        res = ByteToString(buf, startVal)
-        Return res.TrimEnd(Chr(32), Chr(10), Chr(13))
+        Return ByteToString(buf, startVal).TrimEnd(Chr(32), Chr(10), Chr(13))
     End Function
 #Region "Comms"
     Public Shared Function TranslateMessageID(id As Integer) As String
@@ -861,10 +859,7 @@ Public Class DbArchive
         Return 0
     End Function
     Public Function DbCSSendData(s As String)
-        Dim b As String
-        b = s + Chr(0)
-
-        Return DbCSSendData(System.Text.Encoding.UTF8.GetBytes(b), Len(s) + 1)
+        Return DbCSSendData(System.Text.Encoding.UTF8.GetBytes(s + Chr(0)), Len(s) + 1)
 
     End Function
 
@@ -898,9 +893,7 @@ Public Class DbArchive
 
     End Function
     Public Function GetAddressFamily() As AddressFamily
-        Dim af As AddressFamily = IGetAddressFamily()
-
-        Return af
+        Return IGetAddressFamily()
     End Function
 
     Public Function DbCSConnect(conUID As UInt32, newName As String, newPort As Integer) As TcpClient
@@ -1530,7 +1523,7 @@ retry:
 
     End Function
     Public Function DbCSReadServerLog() As Boolean
-        Dim tmpName, logName As String
+        Dim tmpName As String
         Dim rc As Integer
         tmpName = My.Computer.FileSystem.GetTempFileName()
         rc = DbCSGetLog(tmpName)
@@ -1542,8 +1535,7 @@ retry:
             End Try
             Return False
         End If
-        logName = tmpName
-        Dim res As Boolean = ReadLogFile(logName)
+        Dim res As Boolean = ReadLogFile(tmpName)
         Try
             My.Computer.FileSystem.DeleteFile(tmpName)
 
@@ -2549,7 +2541,6 @@ ReadError:
 
     End Function
     Public Function DbCSListImportExport() As Collection
-        Dim numIO As Integer
         Dim i As Integer
         Dim rec As IEEntry
         Dim res As New Collection
@@ -2562,8 +2553,7 @@ ReadError:
         End If
         If msgID <> DbCS_ACKNOWLEDGE Then Return res
 
-        numIO = msgLen
-        For i = 1 To numIO
+        For i = 1 To msgLen
             Dim resStr As String
             Dim resArr As String()
             resStr = DbCSGetString()
@@ -2795,7 +2785,7 @@ ReadError:
         Dim headerFlags As Integer = 0, sz As Integer = 0
         If (Not String.IsNullOrEmpty(source)) Then
             len = source.Length + 1
-            sz = CInt(len And 3)
+            sz = len And 3
             len = len + 4 - sz
             location = location + 4 + len
 
