@@ -14,7 +14,7 @@ Public Class EmailAddForm
 
         For i = 0 To (myArchive.tableCount - 1)
             If myArchive.tables(i).name(0) <> "_" AndAlso _
-                 (myArchive.tables(i).flags And 2UL) = 0 Then
+                 (myArchive.tables(i).flags And DBA_DF.HIDDEN) = 0 Then
                 SrcTableCombo.Items.Add(myArchive.tables(i).name)
             End If
         Next
@@ -42,8 +42,8 @@ Public Class EmailAddForm
         If table Is Nothing Then Exit Sub
         For i = 0 To table.columnCount - 1
             ' Fields that already have a mapping for this table are not offered again.
-            If ((table.columns(i).flags And 2UL) = 0 AndAlso _
-                table.columns(i).fieldType <> 12 AndAlso _
+            If ((table.columns(i).flags And DBA_FieldFlags.FF_HIDDEN) = 0 AndAlso _
+                table.columns(i).fieldType <> DBA_FT.FT_BLOB AndAlso _
                 Not EmailEditorMainForm.MappingExists(SrcTableCombo.Text, table.columns(i).name)) Then
                 DestFieldCombo.Items.Add(table.columns(i).name)
             End If

@@ -68,12 +68,12 @@ Public Class EmailEditorMainForm
             ' A return of 13 is handled as a buffer that is too small. The call is repeated once
             ' with a builder sized to osize, and any second failure falls through to the rc <> 0
             ' check below.
-            If rc = 13 Then
+            If rc = Returns.enumBufferTooSmall Then
                 sboutput = New System.Text.StringBuilder(osize)
                 rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEvn, "DbArchive", sboutput, osize)
             End If
 
-            If rc <> 0 Then
+            If rc <> Returns.enumOk Then
                 MessageBox.Show(MessageFactory.GetString("PE_ERR_NO_MAP"), MessageFactory.GetString("PE_TITLE"))
                 Exit Sub
             End If
