@@ -25,10 +25,10 @@ Public Class DbEmailEditorAboutBox
             ' Path.Combine throw.
             registryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Northbrook Systems\Style\")
             logoPath = CStr(registryKey.GetValue("StylePath"))
-            Dim bgstr As String = CStr(registryKey.GetValue("Style"))
+            Dim style As String = CStr(registryKey.GetValue("Style"))
             ' For example, StylePath "C:\Styles" and Style "Blue" give
             ' "C:\Styles\Blue\MasterLogo.jpg".
-            logoPath = System.IO.Path.Combine(logoPath, bgstr)
+            logoPath = System.IO.Path.Combine(logoPath, style)
             pbLogo.Image = New Bitmap(System.IO.Path.Combine(logoPath, "MasterLogo.jpg"))
 
             lblVersion.Text = String.Format(MessageFactory.GetString("PLUGIN_EMAIL_VERSION", "Version {0}"), GetType(DbEmailEditorAboutBox).Assembly.GetName().Version)
@@ -44,11 +44,11 @@ Public Class DbEmailEditorAboutBox
         Me.Close()
     End Sub
 
-    Private Sub DbLinkAboutBox_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub DbEmailEditorAboutBox_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
     End Sub
 
-    Private Sub DbLinkAboutBox_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub DbEmailEditorAboutBox_Load(sender As Object, e As EventArgs) Handles Me.Load
 
     End Sub
 End Class

@@ -6,11 +6,11 @@ Public Class EmailAddForm
     Public myArchive As DbArchive
     Public mf As EmailEditorMainForm
 
-    Private Sub EmailAddForm_Shown_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub EmailAddForm_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         UIFactory.Instance.AddForm(Me)
         Dim i As Integer
         Dim item As Infragistics.Win.ValueListItem
-        Dim mapping As String
+        Dim mapname As String
 
         For i = 0 To (myArchive.tableCount - 1)
             If myArchive.tables(i).name(0) <> "_" AndAlso _
@@ -22,15 +22,15 @@ Public Class EmailAddForm
         ' mapping.TableName, so mapping must already be assigned by the caller.
         SrcTableCombo.SelectedIndex = 0
 
-        For Each mapping In EmailEditorMainForm.DefinedMappings
-            item = EmailCombo.Items.Add(mapping)
+        For Each mapname In EmailEditorMainForm.DefinedMappings
+            item = EmailCombo.Items.Add(mapname)
             ' Only the display text is translated. The item value stays the raw mapping name.
-            item.DisplayText = COA.Globalization.MessageFactory.GetString("PLUGIN_EMAIL_" & mapping)
+            item.DisplayText = COA.Globalization.MessageFactory.GetString("PLUGIN_EMAIL_" & mapname)
             EmailCombo.SelectedIndex = 0
         Next
     End Sub
 
-    Private Sub UltraComboEditor1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SrcTableCombo.ValueChanged
+    Private Sub SrcTableCombo_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SrcTableCombo.ValueChanged
         Dim i As Integer
         Dim table As rowFormatStruct
         mapping.TableName = SrcTableCombo.Text

@@ -136,11 +136,11 @@ Public Class EmailEditorMainForm
 
 #End Region
 
-    Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub EmailEditorMainForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim srvr As String
         Dim port As String
         Dim rc As Integer
-        Dim err As Integer = 0
+        Dim serverport As Integer = 0
 
         UIFactory.Instance.AddForm(Me)
         'Load archive parameters
@@ -157,15 +157,14 @@ Public Class EmailEditorMainForm
         Me.UltraToolbarsManager1.Toolbars(1).Tools("EditMapping").SharedProps.Enabled = False
         Me.UltraToolbarsManager1.Toolbars(1).Tools("DeleteMapping").SharedProps.Enabled = False
 
-        ' When a server is found, err carries its port rather than an error code. The value is
-        ' used as the port below.
-        srvr = DbLExtension.FindServer("DbArchive", "Read", err)
+        ' When a server is found, serverport receives its port, which is used as the port below.
+        srvr = DbLExtension.FindServer("DbArchive", "Read", serverport)
 
         If srvr = "" Then
             srvr = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Name", ""))
             port = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Port", "31417")) '"Port"
         Else
-            port = err.ToString
+            port = serverport.ToString
         End If
         ' ChangeArchiveServer connects, logs on and reloads by itself, so this method returns in
         ' either case.
@@ -306,7 +305,7 @@ Public Class EmailEditorMainForm
             Case "ChangeServer", "ChangeArchiveServerMenu", "ServerDetails"
                 ChangeArchiveServer()
             Case "Add new mapping"
-                AddNewLink()
+                AddNewMapping()
             Case "Refresh", "RefreshMenu"
                 ReloadData()
 
@@ -317,7 +316,7 @@ Public Class EmailEditorMainForm
                 dlg.ShowDialog()
                 dlg = Nothing
             Case "DeleteMapping"
-                DeleteLink()
+                DeleteMapping()
             Case "Save Changes"
                 SaveChanges()
             Case "EditMapping"
@@ -341,7 +340,7 @@ Public Class EmailEditorMainForm
         Dim osize As Integer = sboutput.Capacity
         Dim root As New XmlDocument
         Dim rc As Integer
-        Dim server As XmlNode
+        Dim mappingsnode As XmlNode
         For Each mp As EmailMapping In myMappings
             xmlStr = String.Concat(xmlStr, _
                 "<EmailMapping><Table>", _
@@ -352,8 +351,8 @@ Public Class EmailEditorMainForm
         Next
         rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEvn, "DbArchive", sboutput, osize)
         doc.LoadXml(sboutput.ToString)
-        server = doc.SelectSingleNode("//EmailMappings")
-        If server Is Nothing Then
+        mappingsnode = doc.SelectSingleNode("//EmailMappings")
+        If mappingsnode Is Nothing Then
             Dim cfg As XmlNode = doc.SelectSingleNode("//CONFIGURATION")
             If cfg Is Nothing Then
                 MessageBox.Show("Incorrectly formatted DbLogin settins")
@@ -362,11 +361,11 @@ Public Class EmailEditorMainForm
             ' A missing EmailMappings element is created under CONFIGURATION. Without
             ' CONFIGURATION nothing is written.
             cfg.AppendChild(doc.CreateNode(XmlNodeType.Element, "", "EmailMappings", ""))
-            server = doc.SelectSingleNode("//EmailMappings")
+            mappingsnode = doc.SelectSingleNode("//EmailMappings")
         End If
         ' Replacing the inner XML drops every stored mapping not in myMappings, which is how
         ' deletions reach the server.
-        server.InnerXml = xmlStr
+        mappingsnode.InnerXml = xmlStr
         rc = DbLoginIf.DbCSSetEnvAppXML(m_runningEvn, "DbArchive", doc.OuterXml)
 
     End Sub
@@ -458,7 +457,7 @@ Public Class EmailEditorMainForm
 
     End Sub
 
-    Private Sub EditLink()
+    Private Sub EditMapping()
         Dim myEmailEditForm As New EmailEditForm
         myEmailEditForm.myArchive = myArchive
         myEmailEditForm.mapping = myMappings.Item(UltraListView1.SelectedItems(0).Index)
@@ -471,7 +470,7 @@ Public Class EmailEditorMainForm
         End If
     End Sub
 
-    Private Sub AddNewLink()
+    Private Sub AddNewMapping()
         Dim myEmailAddForm As New EmailAddForm
 
         myEmailAddForm.myArchive = myArchive
@@ -523,7 +522,7 @@ Public Class EmailEditorMainForm
         End Try
     End Sub
 
-    Private Sub DeleteLink()
+    Private Sub DeleteMapping()
         Dim indx As Integer
 
         If UltraListView1.SelectedItems.Count < 1 Then Exit Sub
