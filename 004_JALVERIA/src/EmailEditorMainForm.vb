@@ -47,12 +47,9 @@ Public Class EmailEditorMainForm
             Dim myMapXML As String
             Dim mField, mTable, mEmail As XmlNode
 
-            Dim foundDoc As Boolean
-
             Dim CfgDoc As New XmlDocument
             Dim sboutput As New Text.StringBuilder(32000)
             Dim osize As Integer = sboutput.Capacity
-            Dim xmlStr As String = String.Empty
             Dim mapping As EmailMapping
             Dim rc As Integer
 
@@ -78,9 +75,7 @@ Public Class EmailEditorMainForm
                 Exit Sub
             End If
 
-            xmlStr = sboutput.ToString()
-
-            CfgDoc.LoadXml(xmlStr)
+            CfgDoc.LoadXml(sboutput.ToString())
             dirty = True
 
             root = CfgDoc.SelectSingleNode("//EmailMappings")
@@ -104,13 +99,10 @@ Public Class EmailEditorMainForm
                 mTable = oneMap.SelectSingleNode("./Table")
                 mField = oneMap.SelectSingleNode("./Field")
                 mEmail = oneMap.SelectSingleNode("./Email")
-                foundDoc = True
-                If (foundDoc) Then
-                    mapping.TableName = mTable.InnerText
-                    mapping.FieldName = mField.InnerText
-                    mapping.EmailField = mEmail.InnerText
-                    myMappings.Add(mapping)
-                End If
+                mapping.TableName = mTable.InnerText
+                mapping.FieldName = mField.InnerText
+                mapping.EmailField = mEmail.InnerText
+                myMappings.Add(mapping)
 
 
             Next
