@@ -167,7 +167,7 @@ Public Class DbLinkMainForm
 
     Private Function ChangeArchiveServer() As Boolean
         Dim dlg As ArchiveServerDetailsForm = New ArchiveServerDetailsForm
-        Dim l As Integer
+        Dim logonresult As Integer
         Dim connected As Boolean
         Dim sName As String
         Dim sPort As String
@@ -205,12 +205,12 @@ Public Class DbLinkMainForm
         ' An empty SIDStr means a logon by name and password; otherwise the session ID is used. A
         ' result of 0 counts as failure.
         If Me.SIDStr = "" Then
-            l = myArchive.DbCSLogon("administrator", "administrator")
+            logonresult = myArchive.DbCSLogon("administrator", "administrator")
         Else
-            l = myArchive.DbCSSIDLogon(Me.SIDStr)
+            logonresult = myArchive.DbCSSIDLogon(Me.SIDStr)
         End If
 
-        If l = 0 Then
+        If logonresult = 0 Then
             MsgBox(String.Format(MessageFactory.GetString("ERR_LOGON_ARCHIVE", "Unable to logon to DbArchive server on {0} ({1})"), sName, sPort))
             ' A failed logon starts the whole change again: it logs off, makes a fresh DbArchive
             ' and shows the dialog once more. Each retry adds one call level.
@@ -228,8 +228,8 @@ Public Class DbLinkMainForm
     ''' Runs after the form is shown, so the server dialog and messages appear over the visible main
     ''' window.
     ''' </summary>
-    Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
-        Dim l As Integer
+    Private Sub DbLinkMainForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        Dim logonresult As Integer
         Dim sName As String
         Dim sPort As String
         Dim sp As Integer
@@ -269,15 +269,15 @@ Public Class DbLinkMainForm
 
         Try
             If Me.SIDStr = "" Then
-                l = myArchive.DbCSLogon("administrator", "administrator")
+                logonresult = myArchive.DbCSLogon("administrator", "administrator")
             Else
-                l = myArchive.DbCSSIDLogon(Me.SIDStr)
+                logonresult = myArchive.DbCSSIDLogon(Me.SIDStr)
             End If
         Catch ex As Exception
-            l = 0
+            logonresult = 0
         End Try
 
-        If l = 0 Then
+        If logonresult = 0 Then
             MsgBox(String.Format(MessageFactory.GetString("ERR_LOGON_ARCHIVE", "Unable to logon to DbArchive server on {0} ({1})"), sName, sPort))
 
             If Not ChangeArchiveServer() Then
