@@ -58,7 +58,7 @@ Public Class DbLExtension
 
         If paramName = "AccessLevel" Then
             Dim dbArchiveApp As New DbArchive
-            Dim ix, ixClosed As Integer
+            Dim ix, logonResult As Integer
 
             If Not accessLevelList = "" Then
                 Return accessLevelList
@@ -79,13 +79,13 @@ Public Class DbLExtension
             dbArchiveApp.DbCSConnect(myServer, myPort)
 
             If SIDStr = "" Then
-                ixClosed = dbArchiveApp.DbCSLogon("administrator", "administrator")
+                logonResult = dbArchiveApp.DbCSLogon("administrator", "administrator")
             Else
-                ixClosed = dbArchiveApp.DbCSSIDLogon(SIDStr)
+                logonResult = dbArchiveApp.DbCSSIDLogon(SIDStr)
 
             End If
 
-            If (ixClosed) Then
+            If (logonResult) Then
                 dbArchiveApp.UnlockAccessLevels()
                 dbArchiveApp.OpenAccessLevels()
                 For ix = 0 To dbArchiveApp.alCount - 1

@@ -15,13 +15,13 @@ Public Class DbPermsAboutBox
 
         Try
             Dim fullImagePath As String
-            Dim versionWindowsImageKey As RegistryKey
+            Dim styleKey As RegistryKey
 
             'Setup to use images from the users chosen style dir
-            versionWindowsImageKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\ElviRa\Style\")
-            fullImagePath = versionWindowsImageKey.GetValue("StylePath")
+            styleKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\ElviRa\Style\")
+            fullImagePath = styleKey.GetValue("StylePath")
 
-            Dim StyleName As String = versionWindowsImageKey.GetValue("Style")
+            Dim StyleName As String = styleKey.GetValue("Style")
 
             fullImagePath = Path.Combine(fullImagePath, StyleName)
             pbLogo.Image = New Bitmap(System.IO.Path.Combine(fullImagePath, "MasterLogo.jpg"))

@@ -142,17 +142,17 @@ Public Class DbPermsMainForm
         Dim row As DataRow
         Dim tbl As DataTable
 
-        Dim sls As Boolean
-        Dim sitn As Boolean
-        Dim sdal As Boolean
+        Dim showSystemTables As Boolean
+        Dim showInternalNames As Boolean
+        Dim showDefaultALs As Boolean
         Dim stool As StateButtonTool
 
         stool = UltraToolbarsManager1.Tools("ViewSystemTablesMenu")
-        sls = stool.Checked
+        showSystemTables = stool.Checked
         stool = UltraToolbarsManager1.Tools("ShowInternalTableNameMenu")
-        sitn = stool.Checked
+        showInternalNames = stool.Checked
         stool = UltraToolbarsManager1.Tools("ViewDefaultALMenu")
-        sdal = stool.Checked
+        showDefaultALs = stool.Checked
 
         tbl = New DataTable("Overview")
 
@@ -196,7 +196,7 @@ Public Class DbPermsMainForm
             'Set some text
             ' If they want to see system display names or the table name has no display
             ' name the display the full hardcoded table name
-            If sitn Or myArchive.tables(I - 1).displayName = "" Then
+            If showInternalNames Or myArchive.tables(I - 1).displayName = "" Then
                 row(0) = myArchive.tables(I - 1).name
             Else
                 row(0) = myArchive.tables(I - 1).displayName
@@ -221,7 +221,7 @@ Public Class DbPermsMainForm
             ' table's row order.
             tbl.Rows.Add(row)
             ' The tooltip shows whichever name the cell does not show.
-            If sitn Then
+            If showInternalNames Then
                 Me.UltraGrid1.Rows(I - 1).ToolTipText = myArchive.tables(I - 1).displayName
             Else
                 Me.UltraGrid1.Rows(I - 1).ToolTipText = myArchive.tables(I - 1).name
@@ -230,17 +230,17 @@ Public Class DbPermsMainForm
             ' Tables whose name starts with "_" are hidden unless the system tables menu item is
             ' checked.
             If myArchive.tables(I - 1).name.Substring(0, 1) = "_" Then
-                Me.UltraGrid1.Rows(I - 1).Hidden = Not sls
+                Me.UltraGrid1.Rows(I - 1).Hidden = Not showSystemTables
             End If
 
         Next
 
         'If there is a check mark to show the administrator 
         If Me.UltraGrid1.DisplayLayout.Bands(0).Columns(1).Header.Caption.Equals("Administrator - full access to everything", StringComparison.CurrentCultureIgnoreCase) Then
-            Me.UltraGrid1.DisplayLayout.Bands(0).Columns(1).Hidden = Not sdal
+            Me.UltraGrid1.DisplayLayout.Bands(0).Columns(1).Hidden = Not showDefaultALs
         End If
         If Me.UltraGrid1.DisplayLayout.Bands(0).Columns.Count > 2 AndAlso Me.UltraGrid1.DisplayLayout.Bands(0).Columns(2).Header.Caption.Equals("Guest - cannot do anything by default", StringComparison.CurrentCultureIgnoreCase) Then
-            Me.UltraGrid1.DisplayLayout.Bands(0).Columns(2).Hidden = Not sdal
+            Me.UltraGrid1.DisplayLayout.Bands(0).Columns(2).Hidden = Not showDefaultALs
         End If
 
         Me.UltraGrid1.DisplayLayout.PerformAutoResizeColumns(True, PerformAutoSizeType.VisibleRows)
@@ -362,18 +362,18 @@ Public Class DbPermsMainForm
         'Find the DbArchive server
         Dim archServerName As String
         Dim archServerPort As String
-        Dim connResult As Integer
+        Dim archServerPortNum As Integer
 
-        connResult = 0
+        archServerPortNum = 0
         ' The server is looked up in order: FindServer first, then the ElviRa key, then the VB
         ' and VBA Program Settings key, with port 31417 when no port is stored. When FindServer
-        ' gives a name, connResult is used as the port.
-        archServerName = DbLExtension.FindServer("DbArchive", "Write", connResult)
+        ' gives a name, the port it gives in archServerPortNum is used.
+        archServerName = DbLExtension.FindServer("DbArchive", "Write", archServerPortNum)
         If archServerName = "" Then
             archServerName = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Name", "")
             archServerPort = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ElviRa\DbConsole\Server", "Port", "31417")
         Else
-            archServerPort = connResult.ToString()
+            archServerPort = archServerPortNum.ToString()
         End If
         If archServerName = "" Then
             archServerName = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DbConsole\Server", "Name", "")
@@ -492,12 +492,12 @@ Public Class DbPermsMainForm
 
         'Sanity check that no tables have the same alDocNo
 
-        Dim cntNo As Integer
+        Dim docNo As Integer
 
         For I As Integer = 1 To myArchive.tableCount
-            cntNo = myArchive.tables(I - 1).alDocNo
+            docNo = myArchive.tables(I - 1).alDocNo
             For J As Integer = I + 1 To myArchive.tableCount
-                If (myArchive.tables(J - 1).alDocNo = cntNo) Then
+                If (myArchive.tables(J - 1).alDocNo = docNo) Then
                     MsgBox( _
                         COA.Globalization.MessageFactory.GetString("ERR_SAME_AL_DOC_NO", "These tables have the same alDocNo, this should be unique.") & vbCrLf & _
                         myArchive.tables(I - 1).name & vbCrLf & _
@@ -509,15 +509,15 @@ Public Class DbPermsMainForm
     End Sub
     Private Sub SaveToServer()
 
-        Dim failResult As Integer
+        Dim updateResult As Integer
 
         'See if the clear access level command is available
         DbLExtension.GetAllowedParamValues("", "", "", "ClearAccessLevel")
 
-        failResult = myArchive.UpdateAccessLevels()
+        updateResult = myArchive.UpdateAccessLevels()
         ' A negative result is shown to the user as the numeric code.
-        If (failResult < 0) Then
-            MsgBox(String.Format(COA.Globalization.MessageFactory.GetString("ERR_FAILED_UPDATE_AL", "Failed to update access levels - {0}"), failResult))
+        If (updateResult < 0) Then
+            MsgBox(String.Format(COA.Globalization.MessageFactory.GetString("ERR_FAILED_UPDATE_AL", "Failed to update access levels - {0}"), updateResult))
         End If
 
         dirty = False
