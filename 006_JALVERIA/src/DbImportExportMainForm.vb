@@ -64,16 +64,16 @@ Public Class DbImportExportMainForm
     ''' Every table action needs exactly one selected item, and Load also needs a server CSV.
     ''' </summary>
     Private Sub UpdateToolbar()
-        Dim [single] As Boolean
+        Dim oneSelected As Boolean
 
-        [single] = (UltraListView1.SelectedItems.Count = 1)
+        oneSelected = (UltraListView1.SelectedItems.Count = 1)
 
-        UltraToolbarsManager1.Tools("UnloadButton").SharedProps.Enabled = [single]
-        UltraToolbarsManager1.Tools("ImportButton").SharedProps.Enabled = [single]
-        UltraToolbarsManager1.Tools("ExportButton").SharedProps.Enabled = [single]
-        UltraToolbarsManager1.Tools("ClearButton").SharedProps.Enabled = [single]
+        UltraToolbarsManager1.Tools("UnloadButton").SharedProps.Enabled = oneSelected
+        UltraToolbarsManager1.Tools("ImportButton").SharedProps.Enabled = oneSelected
+        UltraToolbarsManager1.Tools("ExportButton").SharedProps.Enabled = oneSelected
+        UltraToolbarsManager1.Tools("ClearButton").SharedProps.Enabled = oneSelected
 
-        If [single] = True Then
+        If oneSelected = True Then
             If UltraListView1.SelectedItems(0).SubItems("CSVSize").Value Is Nothing Then
                 UltraToolbarsManager1.Tools("LoadButton").SharedProps.Enabled = False
             Else
