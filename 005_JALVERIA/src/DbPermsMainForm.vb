@@ -78,15 +78,13 @@ Public Class DbPermsMainForm
         Dim serverEnv As String
         Dim serverName As String
         Dim serverPort As Integer
-        Dim title As String
 
         serverName = myArchive.GetServerName
         serverPort = myArchive.GetServerPort
 
         'Get server environment
         serverEnv = myArchive.DbCSGetServerEnv()
-        title = serverEnv & " : " & serverName & "(" & serverPort.ToString() & ")"
-        Me.UltraStatusBar1.Text = title
+        Me.UltraStatusBar1.Text = serverEnv & " : " & serverName & "(" & serverPort.ToString() & ")"
     End Sub
 
     Private Sub UpdateToolBar()
