@@ -8,10 +8,7 @@ Public Class DbImportExportMainForm
     Dim loadedTables As Boolean
 
     Private Sub UpdateServerStatusBar()
-        Dim dbPlatform As String
-
-        dbPlatform = myArchive.DbCSGetServerEnv()
-        UltraStatusBar1.Text = dbPlatform & " : " & myArchive.GetServerName() & "(" & myArchive.GetServerPort().ToString() & ")"
+        UltraStatusBar1.Text = myArchive.DbCSGetServerEnv() & " : " & myArchive.GetServerName() & "(" & myArchive.GetServerPort().ToString() & ")"
     End Sub
 
     Private Sub SaveDisplayLayout()

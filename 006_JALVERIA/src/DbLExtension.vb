@@ -34,7 +34,7 @@ Public Class DbLExtension
             myIF = CType(parentIF, DbLIF)
             ' The button key comes from GetName and must match the "DbImportExport" case in
             ' ButtonClick, or clicks are ignored.
-            Dim btt As Infragistics.Win.UltraWinToolbars.ButtonTool = CType(myIF.AddButton(GetName, "", "", My.Resources.UsbDriveRefresh32), Infragistics.Win.UltraWinToolbars.ButtonTool)
+            Dim btt As Infragistics.Win.UltraWinToolbars.ButtonTool = myIF.AddButton(GetName, "", "", My.Resources.UsbDriveRefresh32)
             If Not btt Is Nothing Then
                 btt.SharedProps.ToolTipText = MessageFactory.GetString("DBIE_TOOLTIP", "DbArchive Import Export")
             End If
