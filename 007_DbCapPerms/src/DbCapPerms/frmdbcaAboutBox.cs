@@ -20,14 +20,14 @@ namespace DbCapPerms {
                 // CreateSubKey makes the key if it is absent, so reading never fails for lack of
                 // the key; missing values become empty strings through the + "" concatenation.
                 Microsoft.Win32.RegistryKey soft = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@"SOFTWARE\ElviRa\Style\");
-                String p = soft.GetValue("StylePath") + "";
-                String st = soft.GetValue("Style") + "";
-                p = System.IO.Path.Combine(p, st);
+                String stylefolder = soft.GetValue("StylePath") + "";
+                String stylename = soft.GetValue("Style") + "";
+                stylefolder = System.IO.Path.Combine(stylefolder, stylename);
                 String BranchLogoFile = ConfigurationManager.AppSettings["BranchLogo"];
 
                 // Any failure here (missing config entry, missing file, bad image) is swallowed,
                 // leaving the logo box empty rather than stopping the dialog.
-                Bitmap bmLogo = new Bitmap(Path.Combine(p, BranchLogoFile));
+                Bitmap bmLogo = new Bitmap(Path.Combine(stylefolder, BranchLogoFile));
                 pbLogo.Image = bmLogo;
             }
             catch { }

@@ -215,23 +215,23 @@ namespace DbCapPerms
         /// </summary>
         string GetPermissionCatagoryStatus(AccessLevel objacclevel)
         {
-            string strdefs = "";
+            string strstatus = "";
 
             int icat = objacclevel.PermissionCatagory();
             if (icat == 0)
             {
-                strdefs = MessageFactory.GetString("DbCapPerms_AccessLevel_ReadOnly", "Read only");
+                strstatus = MessageFactory.GetString("DbCapPerms_AccessLevel_ReadOnly", "Read only");
             }
             else if (icat == 1)
             {
-                strdefs = MessageFactory.GetString("DbCapPerms_AccessLevel_FullControl", "Full control");
+                strstatus = MessageFactory.GetString("DbCapPerms_AccessLevel_FullControl", "Full control");
             }
             else
             {
-                strdefs = MessageFactory.GetString("DbCapPerms_AccessLevel_Custom", "Custom");
+                strstatus = MessageFactory.GetString("DbCapPerms_AccessLevel_Custom", "Custom");
             }
 
-            return strdefs;
+            return strstatus;
         }
 
         /// <summary>
@@ -443,10 +443,10 @@ namespace DbCapPerms
 
             // The tri-state style and string filter apply only to the group column. Child check
             // cells are bool and keep two states.
-            var tempboolval = gvAccessLevel.DisplayLayout.Bands[0].Columns[1];
-            tempboolval.Style = Infragistics.Win.UltraWinGrid.ColumnStyle.TriStateCheckBox;
-            tempboolval.Editor.DataFilter = new CheckEditorStringDataFilter();
-            tempboolval.Style = Infragistics.Win.UltraWinGrid.ColumnStyle.TriStateCheckBox;
+            var groupcheckcolumn = gvAccessLevel.DisplayLayout.Bands[0].Columns[1];
+            groupcheckcolumn.Style = Infragistics.Win.UltraWinGrid.ColumnStyle.TriStateCheckBox;
+            groupcheckcolumn.Editor.DataFilter = new CheckEditorStringDataFilter();
+            groupcheckcolumn.Style = Infragistics.Win.UltraWinGrid.ColumnStyle.TriStateCheckBox;
 
             // Derive each group row's tick from its children, so a partly granted group shows "?".
             ApplyGroupCheckState("DocumentAction");

@@ -323,7 +323,7 @@ namespace DbCapPerms
         {
             try
             {
-                bool wasoriginallyconnected = false;
+                bool originaldisconnected = false;
                 bool connectres = false;
                 frmdbcaServerConnection frmconnection = new frmdbcaServerConnection();
                 frmconnection.ServerName = servername;
@@ -336,7 +336,7 @@ namespace DbCapPerms
                     frmconnection.ShowDialog();
                     if (!frmconnection.OKClicked)
                     {
-                        if (wasoriginallyconnected)
+                        if (originaldisconnected)
                             return -1;
                         return 0;
                     }
@@ -347,11 +347,11 @@ namespace DbCapPerms
                     connectres = DbLExtension.GetServerConnection(frmconnection.ServerName, frmconnection.ServerPort, environment, ref objwcfconnection, ref session, ref filetransfer, ref version, ref strerrmsg);
                     WaitCursorEnabled(false);
                     if (connectres) break;
-                    wasoriginallyconnected = true;
+                    originaldisconnected = true;
                     ErrorAlert(MessageFactory.GetString("DbCapPerms_MessageBox_Title", "Permissions"), strerrmsg);
                 } //while
                 // Server connection OK
-                wasoriginallyconnected = false;
+                originaldisconnected = false;
                 servername = frmconnection.ServerName;
                 serverport = frmconnection.ServerPort;
                 environment = frmconnection.EnvironmentName;
@@ -447,9 +447,9 @@ namespace DbCapPerms
             //
             foreach (AccessLevel acclevel in objacclevels)
             {
-                object[] stritems = new object[3];
-                stritems[0] = acclevel.Name;
-                stritems[1] = acclevel.Description;
+                object[] rowitems = new object[3];
+                rowitems[0] = acclevel.Name;
+                rowitems[1] = acclevel.Description;
                 // Anything that is neither read-only nor full control is shown as Custom.
                 int acccatagory = acclevel.PermissionCatagory();
                 String strperm = "";
@@ -459,8 +459,8 @@ namespace DbCapPerms
                     strperm = MessageFactory.GetString("DbCapPerms_AccessLevel_FullControl", "Full control");
                 else
                     strperm = MessageFactory.GetString("DbCapPerms_AccessLevel_Custom", "Custom");
-                stritems[2] = strperm;
-                dt.Rows.Add(stritems);
+                rowitems[2] = strperm;
+                dt.Rows.Add(rowitems);
             }
             //
             if (gvAccessLevels.Rows.Count > 0)
