@@ -218,11 +218,11 @@ namespace DbCapPerms
             string strstatus = "";
 
             int icat = objacclevel.PermissionCatagory();
-            if (icat == 0)
+            if (icat == (int)AccessLevel.AccessLevelCategory.alcReadOnly)
             {
                 strstatus = MessageFactory.GetString("DbCapPerms_AccessLevel_ReadOnly", "Read only");
             }
-            else if (icat == 1)
+            else if (icat == (int)AccessLevel.AccessLevelCategory.alcFullControl)
             {
                 strstatus = MessageFactory.GetString("DbCapPerms_AccessLevel_FullControl", "Full control");
             }
@@ -457,11 +457,11 @@ namespace DbCapPerms
             // A level that is wholly read-only or wholly full control is pushed through the
             // toolbar shortcuts, so its grid matches exactly what those buttons produce.
             int icat = m_accesslevel.PermissionCatagory();
-            if (icat == 0) //read-only
+            if (icat == (int)AccessLevel.AccessLevelCategory.alcReadOnly) //read-only
             {
                 ApplyReadOnly();
             }
-            else if (icat == 1) //full control
+            else if (icat == (int)AccessLevel.AccessLevelCategory.alcFullControl) //full control
             {
                 ApplyFullControl();
             }

@@ -270,7 +270,7 @@ namespace DbCapPerms
       StringBuilder buf = new StringBuilder(maxbuf);
       buflen = buf.Capacity;
       rtn = V1Common.DbLoginIf.DbCSGetEnvNameList(buf, ref buflen);
-      if (rtn != 0)
+      if (rtn != V1Common.Returns.enumOk)
       {
         MessageBox.Show(string.Format("Error getting environment list, error {0}", rtn), MessageFactory.GetString("DbCapProfiles_MessageBox_Title", "Profiles"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
       }
