@@ -98,27 +98,27 @@ namespace DbCapPerms
         envidx = 0;
         // Selecting an index here raises ucbEnvironment_ValueChanged, which fills the server list
         // for index 0 before the explicit call below runs again.
-        PopulateEnvironmentsDetails(0);
+        PopulateEnvironmentList(0);
       }
       else
       {
-        PopulateEnvironmentsDetails(envidx);
+        PopulateEnvironmentList(envidx);
       }
 
       // Matching is case-insensitive on host but exact on port, so "080" does not match "80".
       int serveridx = FindFirstApplicableServer(envidx, m_servername, m_serverport);
       if (serveridx == -1)
       {
-        PopulateEnvironmentDetails(envidx, 0);
+        PopulateServerList(envidx, 0);
         return;
       }
-      PopulateEnvironmentDetails(envidx, serveridx);
+      PopulateServerList(envidx, serveridx);
 
     }
 
     /// <summary>
     /// Returns -1 when the index is out of range or the environment's servers have not been fetched
-    /// yet. Servers are only fetched in PopulateEnvironmentDetails, which selecting the environment
+    /// yet. Servers are only fetched in PopulateServerList, which selecting the environment
     /// above has already triggered.
     /// </summary>
     private int FindFirstApplicableServer(int envidx, string servername, string serverport)
@@ -191,7 +191,7 @@ namespace DbCapPerms
     /// Server lists are fetched lazily and cached on the environment, so each environment queries
     /// the login service at most once. An empty list is cached too and is not re-fetched.
     /// </summary>
-    private void PopulateEnvironmentDetails(int envindex, int serverindex)
+    private void PopulateServerList(int envindex, int serverindex)
     {
       //get servers which are set up for this environment, if not already got
       if(m_environments[envindex].Servers == null)
@@ -236,7 +236,7 @@ namespace DbCapPerms
       }
     }
 
-    private void PopulateEnvironmentsDetails(int envidx)
+    private void PopulateEnvironmentList(int envidx)
     {
       ucbEnvironment.Items.Clear();
       foreach (DbLEnvironment env in m_environments)
@@ -405,7 +405,7 @@ namespace DbCapPerms
       // server boxes from a stale index.
       ucbDescription.ValueChanged-=ucbDescription_ValueChanged;
 
-      PopulateEnvironmentDetails(ucbEnvironment.SelectedIndex,0);
+      PopulateServerList(ucbEnvironment.SelectedIndex,0);
 
       ucbDescription.ValueChanged+=ucbDescription_ValueChanged;
 
@@ -414,7 +414,7 @@ namespace DbCapPerms
     private void ucbDescription_ValueChanged(object sender, EventArgs e)
     {
        // Indexes m_environments by the environment combo's position, which
-       // PopulateEnvironmentsDetails keeps in step with the list.
+       // PopulateEnvironmentList keeps in step with the list.
        PopulateServerDetails(m_environments[ucbEnvironment.SelectedIndex], ucbDescription.SelectedIndex);
     }
 

@@ -98,25 +98,25 @@ namespace DbCapProfiles
             pos = FindEnvironment(m_environmentname);
             if (pos < 0)
             {
-                PopulateEnvironmentsDetails(0);
+                PopulateEnvironmentList(0);
                 pos = 0;
             }
             else
             {
-                PopulateEnvironmentsDetails(Convert.ToInt32(pos));
+                PopulateEnvironmentList(Convert.ToInt32(pos));
             }
 
-            // Servers is loaded lazily by PopulateEnvironmentDetails. While it is still null this
+            // Servers is loaded lazily by PopulateServerList. While it is still null this
             // returns -1.
             serverpos = FindFirstApplicableServer(pos, m_servername, m_serverport);
             if (serverpos == -1)
             {
-                PopulateEnvironmentDetails(pos, 0);
+                PopulateServerList(pos, 0);
                 return;
             }
             else
             {
-                PopulateEnvironmentDetails(pos, serverpos);
+                PopulateServerList(pos, serverpos);
             }
         }
 
@@ -196,7 +196,7 @@ namespace DbCapProfiles
         /// Servers are fetched once per environment and cached on it. An empty result is cached too
         /// and is not fetched again.
         /// </summary>
-        private void PopulateEnvironmentDetails(int envindex, int serverindex)
+        private void PopulateServerList(int envindex, int serverindex)
         {
             if (m_environments[envindex].Servers == null)
             {
@@ -239,7 +239,7 @@ namespace DbCapProfiles
             }
         }
 
-        private void PopulateEnvironmentsDetails(int envidx)
+        private void PopulateEnvironmentList(int envidx)
         {
             ucbEnvironment.Items.Clear();
             foreach (DbLEnvironment env in m_environments)
@@ -410,13 +410,13 @@ namespace DbCapProfiles
         }
 
         /// <summary>
-        /// PopulateEnvironmentDetails fills the text boxes itself. The description handler is
+        /// PopulateServerList fills the text boxes itself. The description handler is
         /// detached so clearing and reselecting descriptions does not run it midway.
         /// </summary>
         private void ucbEnvironment_ValueChanged(object sender, EventArgs e)
         {
             ucbDescription.ValueChanged -= new EventHandler(this.ucbDescription_ValueChanged);
-            PopulateEnvironmentDetails(ucbEnvironment.SelectedIndex, 0);
+            PopulateServerList(ucbEnvironment.SelectedIndex, 0);
             ucbDescription.ValueChanged += new EventHandler(this.ucbDescription_ValueChanged);
         }
 
