@@ -325,7 +325,7 @@ namespace JALVERIA
 		
 			// The protocol setting is compared case-insensitively against TCP, HTTP and HTTPS. Any
 			// other value shows a message and reports no connection.
-			if (Convert.ToString(ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == (Convert.ToString("TCP")).ToLower())
+			if ((ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == "TCP".ToLower())
 				{
 				if (!objwcfconnection.ConnectWcf(servername, ref session, ref filetransfer, iserverport, ref version, ref strerrmsg))
 					{
@@ -334,7 +334,7 @@ namespace JALVERIA
 					return false;
 					}
 				}
-			else if (Convert.ToString(ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == (Convert.ToString("HTTP")).ToLower())
+			else if ((ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == "HTTP".ToLower())
 				{
 				if (!objwcfconnection.ConnectWcfHttp(servername, ref session, ref filetransfer, iserverport, ref version, ref strerrmsg))
 					{
@@ -343,7 +343,7 @@ namespace JALVERIA
 					return false;
 					}
 				}
-			else if (Convert.ToString(ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == (Convert.ToString("HTTPS")).ToLower())
+			else if ((ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == "HTTPS".ToLower())
 				{
 				if (!objwcfconnection.ConnectWcfHttps(servername,ref session, ref filetransfer, iserverport, ref version, ref strerrmsg))
 					{

@@ -181,7 +181,7 @@ namespace JALVERIA
         // Connect wcf.
         DbCapCommon.ClientIf.ConnectionFaulted = false;
         objwcfconnection = new DbCapCommon.wcfClientService();
-        if(Convert.ToString(System.Configuration.ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == Convert.ToString("TCP").ToLower())
+        if((System.Configuration.ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == "TCP".ToLower())
         {
           if(!objwcfconnection.ConnectWcf(servername, ref session, ref filetransfer, serverportnum, ref version, ref strerrmsg))
           {
@@ -190,7 +190,7 @@ namespace JALVERIA
             return false;
           }
         }
-        else if(Convert.ToString(System.Configuration.ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == Convert.ToString("HTTP").ToLower())
+        else if((System.Configuration.ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == "HTTP".ToLower())
         {
           if(!objwcfconnection.ConnectWcfHttp(servername, ref session, ref filetransfer, serverportnum, ref version, ref strerrmsg))
           {
@@ -200,7 +200,7 @@ namespace JALVERIA
           }
 
         }
-        else if(Convert.ToString(System.Configuration.ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == Convert.ToString("HTTPS").ToLower())
+        else if((System.Configuration.ConfigurationSettings.AppSettings["protocol"] ?? "").ToLower() == "HTTPS".ToLower())
         {
           if(!objwcfconnection.ConnectWcfHttps(servername, ref session, ref filetransfer, serverportnum, ref version, ref strerrmsg))
           {
