@@ -39,10 +39,7 @@ namespace DbCapPerms {
 
         private string GetVersionNumber()
         {
-            System.Reflection.Assembly asm;
-            asm = System.Reflection.Assembly.GetExecutingAssembly();
-            string strVersionNumber = asm.GetName().Version.ToString();
-            return strVersionNumber;
+            return System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString();
         }
 
         private void btnOK_Click(object sender, System.EventArgs e) {

@@ -678,9 +678,7 @@ namespace DbCapPerms
             int igrpidx = FindGroupIndex(name);
             if (igrpidx < 0) return;
 
-            var gridrow = gvAccessLevel.Rows[igrpidx];
-
-            gridrow.Cells[1].Value = bcheck;
+            gvAccessLevel.Rows[igrpidx].Cells[1].Value = bcheck;
         }
 
         /// <summary>
@@ -691,11 +689,7 @@ namespace DbCapPerms
             int igrpidx = FindGroupIndex(name);
             if (igrpidx < 0) return;
 
-            UltraGridRow gridrow = null;
-
-            gridrow = gvAccessLevel.Rows[igrpidx];
-
-            gridrow.Cells[1].Value = bcheck;
+            gvAccessLevel.Rows[igrpidx].Cells[1].Value = bcheck;
 
             CheckGroupSubNodes(igrpidx, bcheck);
         }
