@@ -23,15 +23,12 @@ namespace DbLoginInterface
 				LogError("GetSID failed with error code " + nret);
 			}
 
-			string strsid = sb.ToString();
-			return strsid;
+			return sb.ToString();
         }
 
 		public static int IsGuestUser()
 		{
-			int nret = 0;
-			nret = DbLoginIf.DbCSIsGuestUser();
-			return nret;
+			return DbLoginIf.DbCSIsGuestUser();
 		}
 
 		/// <summary>
@@ -68,7 +65,6 @@ namespace DbLoginInterface
 		public static string GetUserName()
 		{
 			int nret = 0;
-			string strusername;
 
 			int nlen1 = 128;
 			StringBuilder sbusername = new StringBuilder(nlen1);
@@ -84,8 +80,7 @@ namespace DbLoginInterface
 				LogError("DbLogin get current user details failed, error code " + nret);
 				return "";
 			}
-			strusername = sbusername.ToString();
-			return strusername;
+			return sbusername.ToString();
 		}
 
         private static void LogError(string msg)
