@@ -419,13 +419,10 @@ namespace JALVERIA
 
 		internal static bool GetAccessLevels(Object objsession, out List<DbCapCommon.AccessLevel> accesslevels, ref string strerrmsg)
 			{
-			bool bstatus = false;
-		
 			// Clear result
 			accesslevels = new List<DbCapCommon.AccessLevel>();
 
-			bstatus = DbCapCommon.ClientIf.TryGetAccessLevels(objsession, out accesslevels, ref strerrmsg);
-			if (!bstatus)
+			if (!DbCapCommon.ClientIf.TryGetAccessLevels(objsession, out accesslevels, ref strerrmsg))
 				return false;
 
 			return true;
