@@ -46,9 +46,7 @@ namespace DbCapCommon
 			// Ticks is a long, so this integer division drops fractional seconds before the
 			// conversion to double. 1.5 s is 15,000,000 ticks, which gives 1. Dates before 1970
 			// give negative values, truncated toward zero.
-			double seconds = t.Ticks / 10000000; // Convert to seconds
-
-			return seconds;
+			return t.Ticks / 10000000; // Convert to seconds
 		}
 
 		public static DateTime ConvertSecondsToDate(double dateseconds)
@@ -62,9 +60,7 @@ namespace DbCapCommon
 
 			TimeSpan newtime = new TimeSpan(ticks);
 
-			DateTime objd = d1970.Add(newtime);
-
-			return objd;
+			return d1970.Add(newtime);
 		}
 
 		public static bool TryCreate(int year, int month, int day, int hour, int min, int second, out DateTime objdate)
