@@ -430,7 +430,7 @@ namespace DbCapProfiles
 
                 int state_value = 0;
                 string state = "";
-                string dbdesc = "";
+                string tbcdesc = "";
                 string onholddesc = "";
 
                 if (gvStates.Rows[row].Cells[0].Value != null)
@@ -440,7 +440,7 @@ namespace DbCapProfiles
 
                 if (gvStates.Rows[row].Cells[1].Value != null)
                 {
-                    dbdesc = gvStates.Rows[row].Cells[1].Value.ToString();
+                    tbcdesc = gvStates.Rows[row].Cells[1].Value.ToString();
                 }
 
                 if (gvStates.Rows[row].Cells[2].Value != null)
@@ -448,10 +448,10 @@ namespace DbCapProfiles
                     onholddesc = gvStates.Rows[row].Cells[2].Value.ToString();
                 }
 
-                if (int.TryParse(state, out state_value) && (!string.IsNullOrEmpty(dbdesc)) && (!string.IsNullOrEmpty(onholddesc)))
+                if (int.TryParse(state, out state_value) && (!string.IsNullOrEmpty(tbcdesc)) && (!string.IsNullOrEmpty(onholddesc)))
                 {
                     db_state.State = state_value;
-                    db_state.TbcDisplayMessage = dbdesc;
+                    db_state.TbcDisplayMessage = tbcdesc;
                     db_state.OnHoldDisplayMessage = onholddesc;
                     m_profile.DbcStates.Add(db_state);
                 }
@@ -890,20 +890,20 @@ namespace DbCapProfiles
             int deletedindex = tvSubProps.ActiveNode.Index;
 
             m_profile.LineHeaders.Remove(linehdr);
-            int setactipe;
+            int activeindex;
             if (deletedindex >= m_profile.LineHeaders.Count - 1)
             {
-                setactipe = m_profile.LineHeaders.Count - 1;
+                activeindex = m_profile.LineHeaders.Count - 1;
             }
             else                
             {
-                setactipe = deletedindex;
+                activeindex = deletedindex;
             }
 
             DisplayTVSubProps();
-            if (setactipe >= 0)
+            if (activeindex >= 0)
             {
-                SetActiveNode(tvSubProps.Nodes["TVLINECOLUMNROOT"].Nodes[setactipe]);
+                SetActiveNode(tvSubProps.Nodes["TVLINECOLUMNROOT"].Nodes[activeindex]);
             }
             else
             {

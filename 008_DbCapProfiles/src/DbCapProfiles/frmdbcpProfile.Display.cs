@@ -64,12 +64,12 @@ namespace DbCapProfiles
             else
                 m_profile.DocEndMarkSideMode = m_docfiltermodes[0];
             
-			string strdisplayvalue = "";
+			string strtemplatedetectvalue = "";
 
 			// Template detection is kept as a string code, such as "FRONT_BACK", not an int, so it
 			// has its own lookup.
-			if(TemplateDetectValueFromDisplay(ucbTemplateDetect.Text,m_templatedetections,m_templatedetectionsdisplay,out strdisplayvalue))
-				m_profile.TemplateDetectPages = strdisplayvalue;
+			if(TemplateDetectValueFromDisplay(ucbTemplateDetect.Text,m_templatedetections,m_templatedetectionsdisplay,out strtemplatedetectvalue))
+				m_profile.TemplateDetectPages = strtemplatedetectvalue;
 			else
 				m_profile.TemplateDetectPages = m_templatedetections[0];
 
@@ -491,7 +491,7 @@ namespace DbCapProfiles
 		private void LoadGVSubPropsRows(Field objfield)
 		{
 			bool bpatternoverride = (objfield.PatternAllowOverride == 1 ? true:false);
-			bool boverride = (objfield.Hidden == 1 ? true:false);
+			bool bhidden = (objfield.Hidden == 1 ? true:false);
 			int nfound = 0;
 
 			m_gvtagpropkeys.Clear();
@@ -519,7 +519,7 @@ namespace DbCapProfiles
 			m_gvtagpropkeys.Add("Data Location");
 			SetValueCellValueCombo(2,1,m_datalocationsdisplay);
 
-			dt.Rows.Add(new object[] {MessageFactory.GetString("DbCapProfiles_Profile_Prop_Hidden", "Hidden"),boverride});
+			dt.Rows.Add(new object[] {MessageFactory.GetString("DbCapProfiles_Profile_Prop_Hidden", "Hidden"),bhidden});
 			m_gvtagpropkeys.Add("Hidden");
 			SetValueCellCheckboxEditor(3,1);
 			

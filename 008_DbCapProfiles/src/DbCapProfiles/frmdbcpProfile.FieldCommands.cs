@@ -42,37 +42,37 @@ namespace DbCapProfiles
 
 			DbCapCommon.LineHeader line
 				= new DbCapCommon.LineHeader();
-			frmdbcpLineHeaderEntry fildlg
+			frmdbcpLineHeaderEntry linehdrdlg
 				= new frmdbcpLineHeaderEntry
 				( line );
-			fildlg.OCRLicensed = m_ocrlicensed;
+			linehdrdlg.OCRLicensed = m_ocrlicensed;
 
-			fildlg.Text = COA.Globalization.MessageFactory.GetString
+			linehdrdlg.Text = COA.Globalization.MessageFactory.GetString
 				( "DbCapProfiles_Profile_AddLineColumn", "Add Line Level Column" );
-			fildlg.DataTypes = m_datatypes;
-			fildlg.DataTypesDisplay = m_datatypesdisplay;
-			fildlg.LineHeader_Validation = m_field_validation;
-			fildlg.LineHeader_ValidationDisplay = m_field_validationdisplay;
+			linehdrdlg.DataTypes = m_datatypes;
+			linehdrdlg.DataTypesDisplay = m_datatypesdisplay;
+			linehdrdlg.LineHeader_Validation = m_field_validation;
+			linehdrdlg.LineHeader_ValidationDisplay = m_field_validationdisplay;
 			List<DbCapCommon.LineHeader> reservedlineheaders
 				= new List<DbCapCommon.LineHeader>();
 			// Passing -1 keeps every existing column in the reserved list, since the new column
 			// matches none of them.
 			GetRevervedLineHeaderNames( out reservedlineheaders, -1 );
-			fildlg.Reserved = reservedlineheaders;
-			fildlg.ShowDialog();
+			linehdrdlg.Reserved = reservedlineheaders;
+			linehdrdlg.ShowDialog();
 
-			if ( fildlg.OKClicked == false ) return;
+			if ( linehdrdlg.OKClicked == false ) return;
 
 			// Inserting at the reference index puts the new column before it; for example,
 			// reference index 2 makes the new column index 2 and shifts the old one to 3.
-			m_profile.LineHeaders.Insert( index, fildlg.LineHeader );
+			m_profile.LineHeaders.Insert( index, linehdrdlg.LineHeader );
 			// The tree is rebuilt before selecting, because the new node exists only after
 			// DisplayTVSubProps and is found by prefix plus name.
 			DisplayTVSubProps();
 
 			SetActiveNode( tvSubProps.Nodes
 					["TVLINECOLUMNROOT"].Nodes
-					[m_nodelineheaderprefix+fildlg.LineHeader.Name] );
+					[m_nodelineheaderprefix+linehdrdlg.LineHeader.Name] );
 			// Refreshes the property grid for the newly active node before the dirty flag is set.
 			NodeClick( true, null, null );
 			m_lineheadersdirty = true;
@@ -106,36 +106,36 @@ namespace DbCapProfiles
 
 			DbCapCommon.LineHeader line
 				= new DbCapCommon.LineHeader();
-			frmdbcpLineHeaderEntry fildlg
+			frmdbcpLineHeaderEntry linehdrdlg
 				= new frmdbcpLineHeaderEntry
 				( line );
-			fildlg.OCRLicensed = m_ocrlicensed;
+			linehdrdlg.OCRLicensed = m_ocrlicensed;
 
-			fildlg.Text = COA.Globalization.MessageFactory.GetString
+			linehdrdlg.Text = COA.Globalization.MessageFactory.GetString
 				( "DbCapProfiles_Profile_AddLineColumn", "Add Line Level Column" );
-			fildlg.DataTypes = m_datatypes;
-			fildlg.DataTypesDisplay = m_datatypesdisplay;
-			fildlg.LineHeader_Validation = m_field_validation;
-			fildlg.LineHeader_ValidationDisplay = m_field_validationdisplay;
+			linehdrdlg.DataTypes = m_datatypes;
+			linehdrdlg.DataTypesDisplay = m_datatypesdisplay;
+			linehdrdlg.LineHeader_Validation = m_field_validation;
+			linehdrdlg.LineHeader_ValidationDisplay = m_field_validationdisplay;
 			List<DbCapCommon.LineHeader> reservedlineheaders
 				= new List<DbCapCommon.LineHeader>();
 			GetRevervedLineHeaderNames( out reservedlineheaders, -1 );
-			fildlg.Reserved = reservedlineheaders;
-			fildlg.ShowDialog();
+			linehdrdlg.Reserved = reservedlineheaders;
+			linehdrdlg.ShowDialog();
 
-			if ( fildlg.OKClicked == false ) return;
+			if ( linehdrdlg.OKClicked == false ) return;
 
 			// When the reference is the last column, Add appends it; otherwise it goes in at
 			// index+1. With 3 columns and reference index 1, the new column lands at index 2.
 			if ( index == (m_profile.LineHeaders.Count-1) )
-				m_profile.LineHeaders.Add( fildlg.LineHeader );
+				m_profile.LineHeaders.Add( linehdrdlg.LineHeader );
 			else
-				m_profile.LineHeaders.Insert( index+1, fildlg.LineHeader );
+				m_profile.LineHeaders.Insert( index+1, linehdrdlg.LineHeader );
 			DisplayTVSubProps();
 
 			SetActiveNode( tvSubProps.Nodes
 					["TVLINECOLUMNROOT"].Nodes
-					[m_nodelineheaderprefix+fildlg.LineHeader.Name] );
+					[m_nodelineheaderprefix+linehdrdlg.LineHeader.Name] );
 			NodeClick( true, null, null );
 			m_lineheadersdirty = true;
 		}
@@ -158,36 +158,36 @@ namespace DbCapProfiles
 
 			int index = tvSubProps.ActiveNode.Index;
 
-			frmdbcpLineHeaderEntry fildlg
+			frmdbcpLineHeaderEntry linehdrdlg
 				= new frmdbcpLineHeaderEntry
 				( line.Copy() );
-			fildlg.OCRLicensed = m_ocrlicensed;
+			linehdrdlg.OCRLicensed = m_ocrlicensed;
 
-			fildlg.Text = COA.Globalization.MessageFactory.GetString
+			linehdrdlg.Text = COA.Globalization.MessageFactory.GetString
 				( "DbCapProfiles_Profile_EditLineColumn", "Edit Line Level Column" );
-			fildlg.DataTypes = m_datatypes;
-			fildlg.DataTypesDisplay = m_datatypesdisplay;
-			fildlg.LineHeader_Validation = m_field_validation;
-			fildlg.LineHeader_ValidationDisplay = m_field_validationdisplay;
-			List<DbCapCommon.LineHeader> reservedfields
+			linehdrdlg.DataTypes = m_datatypes;
+			linehdrdlg.DataTypesDisplay = m_datatypesdisplay;
+			linehdrdlg.LineHeader_Validation = m_field_validation;
+			linehdrdlg.LineHeader_ValidationDisplay = m_field_validationdisplay;
+			List<DbCapCommon.LineHeader> reservedlineheaders
 				= new List<DbCapCommon.LineHeader>();
 			// The edited column's own index is left out of the reserved list, so keeping its
 			// current name does not clash with itself.
-			GetRevervedLineHeaderNames( out reservedfields, index );
-			fildlg.Reserved = reservedfields;
-			fildlg.ShowDialog();
+			GetRevervedLineHeaderNames( out reservedlineheaders, index );
+			linehdrdlg.Reserved = reservedlineheaders;
+			linehdrdlg.ShowDialog();
 
-			if ( fildlg.OKClicked == false ) return;
+			if ( linehdrdlg.OKClicked == false ) return;
 
 			// Replaces the entry rather than changing it in place, because the dialog worked on
 			// the copy made above.
-			m_profile.LineHeaders[index] = fildlg.LineHeader;
+			m_profile.LineHeaders[index] = linehdrdlg.LineHeader;
 			DisplayTVSubProps();
 
 			// Looked up by the possibly renamed name, after the rebuild has made the node.
 			SetActiveNode( tvSubProps.Nodes
 					["TVLINECOLUMNROOT"].Nodes
-					[m_nodelineheaderprefix+fildlg.LineHeader.Name] );
+					[m_nodelineheaderprefix+linehdrdlg.LineHeader.Name] );
 			NodeClick( true, null, null );
 			m_lineheadersdirty = true;
 		}
@@ -596,12 +596,12 @@ namespace DbCapProfiles
 		{
 			lineheaders = new List<DbCapCommon.LineHeader>();
 
-			for ( int fieldindex=0; fieldindex < m_profile.LineHeaders.Count; 
-				fieldindex++ )
+			for ( int lineheaderindex=0; lineheaderindex < m_profile.LineHeaders.Count; 
+				lineheaderindex++ )
 			{
 				if ( nindextoignore >= 0 )
-					if ( nindextoignore == fieldindex ) continue;
-				lineheaders.Add( m_profile.LineHeaders[fieldindex] );
+					if ( nindextoignore == lineheaderindex ) continue;
+				lineheaders.Add( m_profile.LineHeaders[lineheaderindex] );
 			}
 			return;
 		}
@@ -735,25 +735,25 @@ namespace DbCapProfiles
 			frmdbcpReorder reorder = new frmdbcpReorder();
 			reorder.Caption = COA.Globalization.MessageFactory.GetString
 							( "DbCapProfiles_Profile_LineLevelCols_ReOrderTitle", "Re-order Line Headers" );
-			for ( int fieldindex = 0;
-				fieldindex < m_profile.LineHeaders.Count;
-				fieldindex++ )
-				reorder.Values.Add( m_profile.LineHeaders[fieldindex].Name );
+			for ( int lineheaderindex = 0;
+				lineheaderindex < m_profile.LineHeaders.Count;
+				lineheaderindex++ )
+				reorder.Values.Add( m_profile.LineHeaders[lineheaderindex].Name );
 			reorder.ShowDialog();
 			if ( reorder.OKClicked == false ) return;
 			//rearrange
-			List<DbCapCommon.LineHeader> fields
+			List<DbCapCommon.LineHeader> lineheaders
 				= new List<DbCapCommon.LineHeader>();
 			for ( int rindex = 0;
 				rindex < reorder.Indexes.Count;
 				rindex++ )
 				if ( ( reorder.Indexes[rindex] >= 0 ) &&
 					( reorder.Indexes[rindex] < m_profile.LineHeaders.Count ) )
-					fields.Add( m_profile.LineHeaders[reorder.Indexes[rindex]] );
+					lineheaders.Add( m_profile.LineHeaders[reorder.Indexes[rindex]] );
 			m_profile.LineHeaders.Clear();
-			for ( int fieldindex = 0; fieldindex < fields.Count;
-				fieldindex++ )
-				m_profile.LineHeaders.Add( fields[fieldindex] );
+			for ( int lineheaderindex = 0; lineheaderindex < lineheaders.Count;
+				lineheaderindex++ )
+				m_profile.LineHeaders.Add( lineheaders[lineheaderindex] );
 
 			try
 			{

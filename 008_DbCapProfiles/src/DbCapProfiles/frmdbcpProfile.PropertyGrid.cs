@@ -27,19 +27,19 @@ namespace DbCapProfiles
             strfield_validationdisp.Add(MessageFactory.GetString("DbCapProfiles_Profile_ValidErr_ErrorEmpty", "Error, ignore empty field"));
         }
 
-        private void GetFieldValidationValues(out List<int> nfield_validationdisp)
+        private void GetFieldValidationValues(out List<int> nfield_validation)
         {
-            nfield_validationdisp = new List<int>();
+            nfield_validation = new List<int>();
             // The value list runs parallel to GetFieldValidationDisplay by index, so an entry
             // added, removed or moved here must be matched at the same position there. The first
             // entry, -100, pairs with "Default", which LoadGVSubPropsRows also uses as the
             // fallback.
-            nfield_validationdisp.Add(-100);
-            nfield_validationdisp.Add(0);
-            nfield_validationdisp.Add(1);
-            nfield_validationdisp.Add(257);
-            nfield_validationdisp.Add(2);
-            nfield_validationdisp.Add(258);
+            nfield_validation.Add(-100);
+            nfield_validation.Add(0);
+            nfield_validation.Add(1);
+            nfield_validation.Add(257);
+            nfield_validation.Add(2);
+            nfield_validation.Add(258);
         }
 
         private void GetDataLocationsDisplay(out List<string> strdisplaylist)
@@ -738,17 +738,17 @@ namespace DbCapProfiles
         private void SetFieldDataLocationValidation(Field objfield)
         {
             bool bret = false;
-            int ndloccol = 0;
+            int ndlocrow = 0;
             string strerrmsg = "";
-            ndloccol = FindSubProbKey("Data Location", m_gvtagpropkeys);
+            ndlocrow = FindSubProbKey("Data Location", m_gvtagpropkeys);
             bret = ValidateFieldDataLocation(objfield.DataLocation, objfield, ref strerrmsg);
             // The error is attached only when the Data Location key is present. The try block
             // keeps a grid with fewer rows than keys from raising an exception here.
-            if (!bret && ndloccol >= 0 && ndloccol < m_gvtagpropkeys.Count)
+            if (!bret && ndlocrow >= 0 && ndlocrow < m_gvtagpropkeys.Count)
             {
                 try
                 {
-                    SetValidationError(this.gvSubProps.Rows[ndloccol].Cells[1], strerrmsg);
+                    SetValidationError(this.gvSubProps.Rows[ndlocrow].Cells[1], strerrmsg);
                 }
                 catch { }
             }
@@ -757,11 +757,11 @@ namespace DbCapProfiles
         private void SetFieldCandidateValidation(Field objfield)
         {
             bool bret = false;
-            int ncandcol = 0;
+            int ncandrow = 0;
             string strerrmsg = "";
             if (m_candidateslist.Count > 0)
             {
-                ncandcol = FindSubProbKey("Candidate Reference", m_gvtagpropkeys);
+                ncandrow = FindSubProbKey("Candidate Reference", m_gvtagpropkeys);
                 // An empty candidate is always accepted. Only a non-empty value is checked against
                 // the candidate list.
                 if (String.IsNullOrEmpty(objfield.Candidate))
@@ -772,7 +772,7 @@ namespace DbCapProfiles
                 {
                     bret = ValidateFieldCandidateRef(objfield.Candidate, ref strerrmsg);
                 }
-                if (!bret && ncandcol >= 0 && ncandcol < m_gvtagpropkeys.Count)
+                if (!bret && ncandrow >= 0 && ncandrow < m_gvtagpropkeys.Count)
                 {
                     // The error is shown only for page-based locations, the same set under which
                     // the candidate row is editable.
@@ -781,7 +781,7 @@ namespace DbCapProfiles
                     {
                         try
                         {
-                            SetValidationError(this.gvSubProps.Rows[ncandcol].Cells[1], strerrmsg);
+                            SetValidationError(this.gvSubProps.Rows[ncandrow].Cells[1], strerrmsg);
                         }
                         catch { }
                     }
