@@ -914,8 +914,8 @@ namespace DbCapProfiles
         }
         #endregion
 
-        #region AddLineHeaderFromHeaderNode()
-        private void AddLineHeaderFromHeaderNode()
+        #region AddLineHeaderFromLineColumnRoot()
+        private void AddLineHeaderFromLineColumnRoot()
         {
             if (tvSubProps.ActiveNode == null)
                 return;

@@ -789,7 +789,7 @@ namespace DbCapProfiles
 			}
 			if ( tvSubProps.ActiveNode.Key == "TVLINECOLUMNROOT" )
 			{
-				AddLineHeaderFromHeaderNode();
+				AddLineHeaderFromLineColumnRoot();
 				return;
 			}
 		}
