@@ -189,7 +189,7 @@ namespace DbCapProfiles
         return;
       }
 
-      UltraTreeNode node = tvSubProps.ActiveNode as UltraTreeNode;
+      UltraTreeNode node = tvSubProps.ActiveNode;
       if(node.Key == "TVHEADERROOT")
       {
         if(node.Nodes.Count == 0)
@@ -598,7 +598,7 @@ namespace DbCapProfiles
         return;
       }
 
-      UltraTreeNode node = tvSubProps.ActiveNode as UltraTreeNode;
+      UltraTreeNode node = tvSubProps.ActiveNode;
       if(node.Key == "TVHEADERROOT")
       {
         if(node.Nodes.Count == 0)
