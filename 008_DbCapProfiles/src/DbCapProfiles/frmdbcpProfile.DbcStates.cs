@@ -375,7 +375,6 @@ namespace DbCapProfiles
 
             for (int row = 0; row < ultragrid.Rows.Count; row++)
             {
-                UltraGridRow ultragridrow = ultragrid.Rows[row];
                 if ((currentrowidx >= 0) && (currentrowidx == row))
                     continue;
 
@@ -426,7 +425,6 @@ namespace DbCapProfiles
             for (int row = 0; row < gvStates.Rows.Count; row++)
             {
                 dbcState db_state = new dbcState();
-                UltraGridRow ultragridrow = gvStates.Rows[row];
 
                 int state_value = 0;
                 string state = "";
@@ -786,7 +784,6 @@ namespace DbCapProfiles
         private bool ErrorCellFound(UltraGrid ultragrid, ref int rowidx, ref int colidx)
         {
             DataTable dt = (DataTable)ultragrid.DataSource;
-            DataRow dr = dt.Rows.Count > 0 ? dt.Rows[0] : null;
 
             rowidx = 0;
             while (rowidx < ultragrid.Rows.Count)
@@ -809,8 +806,7 @@ namespace DbCapProfiles
 		#region SetValidationError()
         private void SetValidationError(UltraGridCell objcell, string strmsg)
         {
-            Infragistics.Win.UltraWinGrid.UltraGridRow ultragridrow = objcell.Row;
-            DataRowView rowview = (DataRowView)ultragridrow.ListObject;
+            DataRowView rowview = (DataRowView)objcell.Row.ListObject;
 
             rowview.Row.SetColumnError(objcell.Column.Index, strmsg);
         }
@@ -929,9 +925,7 @@ namespace DbCapProfiles
         #region AddLineHeader()
         private void AddLineHeader()
         {
-            LineHeader linehdr = new LineHeader();
-
-            frmdbcpLineHeaderEntry linehdr_e = new frmdbcpLineHeaderEntry(linehdr);
+            frmdbcpLineHeaderEntry linehdr_e = new frmdbcpLineHeaderEntry(new LineHeader());
             linehdr_e.OCRLicensed = m_ocrlicensed;
             linehdr_e.Text = MessageFactory.GetString("DbCapProfiles_Profile_AddLineColumn", "Add Line Level Column");
 

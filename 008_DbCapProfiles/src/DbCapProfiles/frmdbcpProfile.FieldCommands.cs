@@ -40,11 +40,9 @@ namespace DbCapProfiles
 			// builds the child nodes in the same order as m_profile.LineHeaders.
 			int index = activenode.Index;
 
-			DbCapCommon.LineHeader line
-				= new DbCapCommon.LineHeader();
 			frmdbcpLineHeaderEntry linehdrdlg
 				= new frmdbcpLineHeaderEntry
-				( line );
+				( new DbCapCommon.LineHeader() );
 			linehdrdlg.OCRLicensed = m_ocrlicensed;
 
 			linehdrdlg.Text = COA.Globalization.MessageFactory.GetString
@@ -104,11 +102,9 @@ namespace DbCapProfiles
 
 			int index = activenode.Index;
 
-			DbCapCommon.LineHeader line
-				= new DbCapCommon.LineHeader();
 			frmdbcpLineHeaderEntry linehdrdlg
 				= new frmdbcpLineHeaderEntry
-				( line );
+				( new DbCapCommon.LineHeader() );
 			linehdrdlg.OCRLicensed = m_ocrlicensed;
 
 			linehdrdlg.Text = COA.Globalization.MessageFactory.GetString
