@@ -145,7 +145,7 @@ namespace DbCapProfiles
                 stroutdisplay = "FRONT_BACK_REVERSE";
                 return true;
             }
-            else if (nvalue == 1 /*front*/)
+            else if (nvalue == (int)PageRangeConsts.CONST_FRONT_PAGE)
             {
                 stroutdisplay = "FRONT";
                 return true;
@@ -155,7 +155,7 @@ namespace DbCapProfiles
                 stroutdisplay = "FRONT_REVERSE";
                 return true;
             }
-            else if (nvalue == 2 /*back*/)
+            else if (nvalue == (int)PageRangeConsts.CONST_BACK_PAGE)
             {
                 stroutdisplay = "BACK";
                 return true;
@@ -800,7 +800,7 @@ namespace DbCapProfiles
             }
             // Values -3 and -4 are predefined user data, and the profile may hold only one such
             // field.
-            if (nvalue == -3 || nvalue == -4)
+            if (nvalue == (int)DataLocation.location_user || nvalue == (int)DataLocation.location_eform)
             {//only one predefined user data field is allowed
                 if (Common.FieldUserDataAlreadyExists(objfield, m_profile))
                 {

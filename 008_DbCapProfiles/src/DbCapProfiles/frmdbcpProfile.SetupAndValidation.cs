@@ -217,10 +217,10 @@ namespace DbCapProfiles
          uoptsOCRPages.Items[0].DisplayText = MessageFactory.GetString("DbCapProfiles_Profile_ChkBox_All", "All pages");
          uoptsOCRPages.Items[1].DisplayText = MessageFactory.GetString("DbCapProfiles_Profile_ChkBox_FirstLast", "First and last only");
          // Localize tabs.
-         utabProperties.Tabs[0].Text = MessageFactory.GetString("DbCapProfiles_Profile_TabMain", "Main");
+         utabProperties.Tabs[(int)TabPosition.PROPERTIES].Text = MessageFactory.GetString("DbCapProfiles_Profile_TabMain", "Main");
          utabProperties.Tabs[1].Text = MessageFactory.GetString("DbCapProfiles_Profile_TabMisc", "Miscellaneous");
-         utabProperties.Tabs[2].Text = MessageFactory.GetString("DbCapProfiles_Profile_TabStates", "Queue states");
-         utabProperties.Tabs[3].Text = MessageFactory.GetString("DbCapProfiles_Profile_TabReasons", "Reason messages");
+         utabProperties.Tabs[(int)TabPosition.DBCSTATUS].Text = MessageFactory.GetString("DbCapProfiles_Profile_TabStates", "Queue states");
+         utabProperties.Tabs[(int)TabPosition.REASONS].Text = MessageFactory.GetString("DbCapProfiles_Profile_TabReasons", "Reason messages");
          //
          m_profile = profile;
          m_templatedetection = templatedetection;
@@ -434,7 +434,7 @@ namespace DbCapProfiles
          {
             if (string.IsNullOrEmpty(m_profile.LineHeaders[i].Name))
             {
-               utabProperties.SelectedTab = utabProperties.Tabs[0];
+               utabProperties.SelectedTab = utabProperties.Tabs[(int)TabPosition.PROPERTIES];
                WarningAlert(MessageFactory.GetString("DbCapProfiles_MessageBox_Title", "Profiles"), MessageFactory.GetString("DbCapProfiles_LineHdrError_SpecifiedNameMissing", "Line header specified that does not have a name."));
                return false;
             }
@@ -442,7 +442,7 @@ namespace DbCapProfiles
             // Check if this is name is used by another profile, error if so.
             if (LineHeaderNameAlreadyExists(m_profile.LineHeaders[i], m_profile.LineHeaders[i].Name))
             {
-               utabProperties.SelectedTab = utabProperties.Tabs[0];
+               utabProperties.SelectedTab = utabProperties.Tabs[(int)TabPosition.PROPERTIES];
                WarningAlert(MessageFactory.GetString("DbCapProfiles_MessageBox_Title", "Profiles"), string.Format(MessageFactory.GetString("DbCapProfiles_LineHdrError_SpecifiedNameDuplicated", "Line header '{0}' name is already used, please modify."), m_profile.LineHeaders[i].Name));
                return false;
             }
@@ -594,7 +594,7 @@ namespace DbCapProfiles
             // Can't be a Dbase field keyword.
             if (Globals.IsDBaseKeyword(m_profile.Fields[i].Name))
             {
-               utabProperties.SelectedTab = utabProperties.Tabs[0];
+               utabProperties.SelectedTab = utabProperties.Tabs[(int)TabPosition.PROPERTIES];
                // The node key is the field prefix plus the field name, the same key UpdateTreeView
                // builds; renaming a field without rebuilding the tree would make this lookup miss.
                SetActiveNode(tvSubProps.Nodes["TVHEADERROOT"].Nodes[m_nodefieldprefix + m_profile.Fields[i].Name]);
@@ -607,7 +607,7 @@ namespace DbCapProfiles
             // Can't be a System field keyword.
             if (Globals.IsDBCaptureKeyword(m_profile.Fields[i].Name))
             {
-               utabProperties.SelectedTab = utabProperties.Tabs[0];
+               utabProperties.SelectedTab = utabProperties.Tabs[(int)TabPosition.PROPERTIES];
                SetActiveNode(tvSubProps.Nodes["TVHEADERROOT"].Nodes[m_nodefieldprefix + m_profile.Fields[i].Name]);
                if (bwarning)
                {
@@ -622,7 +622,7 @@ namespace DbCapProfiles
             // No multibyte support.
             if (!Globals.SQLNameSequenceIsValid(m_profile.Fields[i].Name))
             {
-               utabProperties.SelectedTab = utabProperties.Tabs[0];
+               utabProperties.SelectedTab = utabProperties.Tabs[(int)TabPosition.PROPERTIES];
                SetActiveNode(tvSubProps.Nodes["TVHEADERROOT"].Nodes[m_nodefieldprefix + m_profile.Fields[i].Name]);
                if (bwarning)
                {
@@ -643,7 +643,7 @@ namespace DbCapProfiles
             {  // Checks field exists among the header/footer base fields using the field name as a key.
                if (!ValidategvSubPropsField(fld))
                {
-                  utabProperties.SelectedTab = utabProperties.Tabs[0];
+                  utabProperties.SelectedTab = utabProperties.Tabs[(int)TabPosition.PROPERTIES];
                   if (bwarning)
                   {
                      WarningAlert(MessageFactory.GetString("DbCapProfiles_MessageBox_Title", "Profiles"), MessageFactory.GetString("DbCapProfiles_Profile_FieldDataErrors", "Data errors found in header tags section."));
@@ -660,7 +660,7 @@ namespace DbCapProfiles
             // field.
             if (!ValidateFieldDataLocation(m_profile.Fields[i].DataLocation, m_profile.Fields[i], ref sname))
             {
-               utabProperties.SelectedTab = utabProperties.Tabs[0];
+               utabProperties.SelectedTab = utabProperties.Tabs[(int)TabPosition.PROPERTIES];
                SetActiveNode(tvSubProps.Nodes["TVHEADERROOT"].Nodes[m_nodefieldprefix + m_profile.Fields[i].Name]);
                // The node click reloads the grid for the newly active field before SelectCell
                // looks up its "Data Location" row.
@@ -693,7 +693,7 @@ namespace DbCapProfiles
                   }
                   if (!bvalid)
                   {
-                     utabProperties.SelectedTab = utabProperties.Tabs[0];
+                     utabProperties.SelectedTab = utabProperties.Tabs[(int)TabPosition.PROPERTIES];
                      SetActiveNode(tvSubProps.Nodes["TVHEADERROOT"].Nodes[m_nodefieldprefix + m_profile.Fields[i].Name]);
                      NodeClick(true, null, null);
                      TrySetActiveControl(gvSubProps);
