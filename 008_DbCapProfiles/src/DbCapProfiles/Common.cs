@@ -13,22 +13,22 @@ namespace DbCapProfiles
         public static List<string> GetScriptsFromServer(object session)
         {
             string strerrmsg = "";
-            string version = "";
-            string sitename = "";
-            string siteusername = "";
-            string sitemachinename = "";
-            string connstr = "";
-            string pingtime = "";
+            string profilesdir = "";
+            string queuedir = "";
+            string templatedir = "";
+            string dbformdir = "";
+            string dbformcmd = "";
+            string postcapturedir = "";
             List<Profile> profiles = new List<Profile>();
             List<TemplateDetectTypes> detecttypes = new List<TemplateDetectTypes>();
             Candidates candidates = new Candidates();
             List<string> scripts = new List<string>();
-            bool enableedit = false;
+            bool usedbase = false;
 
             // Only the script list is returned; every other support value, including any error
             // text written into strerrmsg, is dropped, so a failed call yields whatever list the
             // call leaves in scripts.
-            ClientIf.TryGetSupportDataForProfileMgr(session, out version, out sitename, out siteusername, out sitemachinename, out connstr, out pingtime, out profiles, out detecttypes, out candidates, out scripts, out enableedit, ref strerrmsg);
+            ClientIf.TryGetSupportDataForProfileMgr(session, out profilesdir, out queuedir, out templatedir, out dbformdir, out dbformcmd, out postcapturedir, out profiles, out detecttypes, out candidates, out scripts, out usedbase, ref strerrmsg);
             return scripts; 
         }
 
