@@ -241,33 +241,33 @@ namespace DbCapProfiles
 		/// </summary>
 		private bool FieldValid()
 		{
-			bool bre = false;
+			bool berror = false;
 
 			// All checks below run even after one fails. Each SetError replaces the previous
 			// message, so only the last failing check's text is shown.
 			if ( string.IsNullOrEmpty ( utxtName.Text) )
 			{
 				errorProvider1.SetError (utxtName, MessageFactory.GetString("DbCapProfiles_PropError_NameMissing", "Name has not been specified, you must provide a valid name.") );
-				bre = true;
+				berror = true;
 			}
 
 			if (this.FieldReserved( utxtName.Text) == true )
 			{
 				errorProvider1.SetError(this.utxtName, MessageFactory.GetString("DbCapProfiles_PropError_NameReserved", "Name is already used, please modify.") );
-				bre = true;
+				berror = true;
 			}
 
 			// Database and system keyword checks are separate so each gets its own message.
 			if ( Globals.IsDBaseKeyword ( utxtName.Text ) )
 			{
 				errorProvider1.SetError (utxtName, MessageFactory.GetString("DbCapProfiles_PropError_NameDBaseReserved", "Name is a reserved database keyword.") );
-				bre = true;
+				berror = true;
 			}
 
 			if ( Globals.IsDBCaptureKeyword ( utxtName.Text ) )
 			{
 				errorProvider1.SetError (utxtName, MessageFactory.GetString("DbCapProfiles_PropError_NameSystemReserved", "Name is a reserved system keyword.") );
-				bre = true;
+				berror = true;
 			}
 
 			// Name syntax is checked last, so its message wins whenever the name is both illegal
@@ -275,10 +275,10 @@ namespace DbCapProfiles
 			if (!Globals.SQLNameSequenceIsValid( utxtName.Text) )
 			{
 				errorProvider1.SetError (utxtName, MessageFactory.GetString("DbCapProfiles_PropError_NameIllegal", "Illegal name, you must provide a valid name.") );
-				bre = true;
+				berror = true;
 			}
 
-			if (bre)
+			if (berror)
 				return false;
 
 			// Name and display name are written only when every name check passes. The display

@@ -404,7 +404,7 @@ namespace DbCapProfiles
         /// </summary>
         private int ChangeServerConnection(ref string servername, ref string serverport, ref string environment, ref DbCapCommon.wcfClientService objwcfconnection, ref object session, ref object filetransfer, ref int version, ref string strerrmsg)
         {
-            bool bfirstpass = false;
+            bool boriginaldisconnected = false;
             bool bsuccess = false;
             using (frmdbcpServerConnection frmserver = new frmdbcpServerConnection())
             {
@@ -420,7 +420,7 @@ namespace DbCapProfiles
                     frmserver.ShowDialog();
                     if (!frmserver.OKClicked)
                     {
-                        if (bfirstpass)
+                        if (boriginaldisconnected)
                         {
                             return -1;
                         }
@@ -439,10 +439,10 @@ namespace DbCapProfiles
                     {
                         break;
                     }
-                    bfirstpass = true;
+                    boriginaldisconnected = true;
                     ErrorAlert(MessageFactory.GetString("DbCapProfiles_MessageBox_Title", "Profiles"), strerrmsg);
                 }
-                bfirstpass = false;
+                boriginaldisconnected = false;
 
                 servername = frmserver.ServerName;
                 serverport = frmserver.ServerPort;
@@ -1471,13 +1471,13 @@ namespace DbCapProfiles
                 }
             }
 
-            frmdbcpProgress frmproblem = new frmdbcpProgress();
-            frmproblem.min = 0;
-            frmproblem.max = nnumdocs;
-            frmproblem.Text = MessageFactory.GetString("DbCapProfiles_Progress_QueueUpdate_Caption", "Queue Update");
+            frmdbcpProgress frmprogress = new frmdbcpProgress();
+            frmprogress.min = 0;
+            frmprogress.max = nnumdocs;
+            frmprogress.Text = MessageFactory.GetString("DbCapProfiles_Progress_QueueUpdate_Caption", "Queue Update");
             // The progress window opens only when there is at least one document to process.
             if (nnumdocs > 0)
-                frmproblem.Show();
+                frmprogress.Show();
 
             for (int z = 0; z < querytables.Count; z++)
             {
@@ -1489,11 +1489,11 @@ namespace DbCapProfiles
                         // a string.
                         int docid = (int)dr["doc_id"];
                         string strdocid = docid.ToString();
-                        frmproblem.value += 1;
+                        frmprogress.value += 1;
                         // The "[Percent]" token is passed as {0}, so the formatted text contains
                         // it literally for the progress form to use.
-                        frmproblem.progtext = string.Format(MessageFactory.GetString("DbCapProfiles_Progress_QueueUpdate_Feedback", "Completed {0}%. Processing document {1}."), "[Percent]", strdocid);
-                        frmproblem.Refresh();
+                        frmprogress.progtext = string.Format(MessageFactory.GetString("DbCapProfiles_Progress_QueueUpdate_Feedback", "Completed {0}%. Processing document {1}."), "[Percent]", strdocid);
+                        frmprogress.Refresh();
                         if (DbCapCommon.ClientIf.TryUpdateDocumentAddTableTags(m_session, profiles[z].Profile, strdocid, ref strerrmsg) < 0)
                         {
                             berror = true;
@@ -1501,7 +1501,7 @@ namespace DbCapProfiles
                     }
                 }
             }
-            frmproblem.Hide();
+            frmprogress.Hide();
             if (berror)
             {
                 ErrorAlert(MessageFactory.GetString("DbCapProfiles_MessageBox_Title", "Profiles"), MessageFactory.GetString("DbCapProfiles_QueueUpdate_Errors", "Errors were encountered during the queue update routine, check server logs."));
