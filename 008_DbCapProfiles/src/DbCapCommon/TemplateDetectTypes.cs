@@ -293,8 +293,8 @@ namespace DbCapCommon
                     else if (strarg1.ToUpper() == @"DISCARDCOUNT")
                     {
                         m_discardindentifiers.Clear();
-                        int ndtypes = ApplySettingToNumeric(strarg2, 0);
-                        for (int i = 0; i < ndtypes; i++)
+                        int ndiscards = ApplySettingToNumeric(strarg2, 0);
+                        for (int i = 0; i < ndiscards; i++)
                         {
                             // Looks up Discard1 to DiscardN, where N is the count. Missing or
                             // empty entries are dropped, so the list can be shorter than the
@@ -397,8 +397,8 @@ namespace DbCapCommon
                         {
                             // Search entries are added to the existing list without clearing it. A
                             // repeated SearchCount line adds the entries a second time.
-                            int ndtypes = ApplySettingToNumeric(strarg2, 0);
-                            for (int i = 0; i < ndtypes; i++)
+                            int nsearches = ApplySettingToNumeric(strarg2, 0);
+                            for (int i = 0; i < nsearches; i++)
                             {
                                 strfoundarg = FindValue(@"SEARCH" + (i + 1), lsttemplatedetecttype);
                                 if (String.IsNullOrEmpty(strfoundarg) == false)
@@ -473,7 +473,7 @@ namespace DbCapCommon
         private bool ReadFileSettings(string filename, ref string strerrmsg)
         {
             StreamReader sr = null;
-            string text1;
+            string strline;
             string currentsection = "";
 
             List<string> objsection = new List<string>();
@@ -490,12 +490,12 @@ namespace DbCapCommon
 				sr = new StreamReader(filename, Encoding.Default);
                 // ReadLine does not keep line-break characters, and lines made only of whitespace
                 // are skipped after Trim.
-                while ((text1 = sr.ReadLine()) != null)
+                while ((strline = sr.ReadLine()) != null)
                 {
-                    if (String.IsNullOrEmpty(text1) == false)
+                    if (String.IsNullOrEmpty(strline) == false)
                     {
-                        text1 = text1.Trim();
-                        int nlength = text1.Length;
+                        strline = strline.Trim();
+                        int nlength = strline.Length;
                         if (nlength == 0)
                         {
                             continue;
@@ -503,7 +503,7 @@ namespace DbCapCommon
                         // A header is any trimmed line that starts with "[" and ends with "]". A
                         // single "[" counts as a header too, because its first and last character
                         // are the same.
-                        if (text1.Substring(0, 1) == "[" && text1.Substring(nlength - 1) == "]")
+                        if (strline.Substring(0, 1) == "[" && strline.Substring(nlength - 1) == "]")
                         {
                             // A header with no lines keeps its list, so the lines that follow are
                             // stored under the next header.
@@ -512,11 +512,11 @@ namespace DbCapCommon
                                 m_tpldtfilesections.Add(currentsection, objsection);
                                 objsection = new List<string>();
                             }
-                            currentsection = text1.ToUpper();
+                            currentsection = strline.ToUpper();
                         }
                         else
                         {
-                            objsection.Add(text1);
+                            objsection.Add(strline);
                         }
                     }
                 }
