@@ -121,7 +121,7 @@ namespace DbCapRemote
         /// Moves the table extraction at pos to a new data location, sheet and page extract
         /// setting.
         /// </summary>
-        public abstract bool SetTableExtractLocation(int pos, int newdatalocation, int newsheetidMainx, int newpageextract, ref string strerrmsg);
+        public abstract bool SetTableExtractLocation(int pos, int newdatalocation, int newsheetidx, int newpageextract, ref string strerrmsg);
 
         public abstract bool SaveMainProperties(int ocrpages, int flattenduplex, int linelevel, ref string strerrmsg);
 
