@@ -332,7 +332,7 @@ namespace DbCapProfiles
 
 			if (ctlinvalid != null)
 			{
-				this.TrySetActiveControl ( (Control) ctlinvalid);
+				this.TrySetActiveControl ( ctlinvalid);
 				return false;
 			}
 

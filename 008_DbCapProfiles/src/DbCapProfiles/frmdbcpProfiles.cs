@@ -1783,7 +1783,7 @@ namespace DbCapProfiles
         /// </summary>
         private void lvProfiles_MouseUp(object sender, MouseEventArgs e)
         {
-            UIElement lUIElement = (UIElement)((UltraListView)sender).UIElement;
+            UIElement lUIElement = ((UltraListView)sender).UIElement;
             lUIElement = lUIElement.ElementFromPoint(new System.Drawing.Point(e.X, e.Y));
             if (lUIElement == null) return;
             UltraListViewItem lItem = (lUIElement.GetContext(typeof(UltraListViewItem))) as UltraListViewItem;
