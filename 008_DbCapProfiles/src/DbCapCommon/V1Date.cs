@@ -14,8 +14,7 @@ namespace DbCapCommon
             DateTime dteout;
             if (DateTime.TryParse(strvalue, out dteout))
                 return dteout;
-            dteout = DateTime.Now;
-            return dteout;
+            return DateTime.Now;
         }
 
         /// <summary>
@@ -28,8 +27,7 @@ namespace DbCapCommon
             TimeSpan objtimespan = objdate - dte1970;
             // Ticks / TicksPerSecond is long division, so the result is always a whole number of
             // seconds.
-            double dateseconds = objtimespan.Ticks / TimeSpan.TicksPerSecond;
-            return dateseconds;
+            return objtimespan.Ticks / TimeSpan.TicksPerSecond;
         }
 
         public static DateTime ConvertSecondsToDate(double dateseconds)
@@ -39,8 +37,7 @@ namespace DbCapCommon
             // rounds any fractional tick.
             long lngdateseconds = System.Convert.ToInt64((dateseconds * 10000000));
             TimeSpan objtimespan = new TimeSpan(lngdateseconds);
-            DateTime dte = dte1970.Add(objtimespan);
-            return dte;
+            return dte1970.Add(objtimespan);
         }
 
         /// <summary>
