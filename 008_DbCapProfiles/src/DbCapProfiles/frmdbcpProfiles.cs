@@ -834,7 +834,6 @@ namespace DbCapProfiles
         private int NumDocumentsQueuedForProfile(string name, ref string strerrmsg)
         {
             DataSet dataset = null;
-            DataTable datatable = null;
             int nret = DbCapCommon.ClientIf.TrySQLExecuteQueryData(m_session, "SELECT doc_id FROM Queue WHERE profile = '" + SqlQuote(name) + "'", ref dataset, ref strerrmsg);
             if (nret < 0)
             {
@@ -845,8 +844,7 @@ namespace DbCapProfiles
                 strerrmsg = "Unable to query queue for affected documents.";
                 return -1;
             }
-            datatable = dataset.Tables[0];
-            return datatable.Rows.Count;
+            return dataset.Tables[0].Rows.Count;
         }
 
         /// <summary>

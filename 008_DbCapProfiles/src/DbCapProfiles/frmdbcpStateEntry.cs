@@ -189,8 +189,7 @@ namespace DbCapProfiles
         {
             try
             {
-                bool bresult = reserved[nvalue];
-                return bresult;
+                return reserved[nvalue];
             }
             catch
             {
