@@ -283,14 +283,8 @@ namespace JALVERIA
 
     internal static bool GetAccessLevels(object objsession, out List<DbCapCommon.AccessLevel> accesslevels, ref string strerrmsg)
     {
-      bool ret;
-
       accesslevels = new List<DbCapCommon.AccessLevel>();
-      ret = DbCapCommon.ClientIf.TryGetAccessLevels(objsession, out accesslevels, ref strerrmsg);
-      if(!ret)
-        return false;
-
-      return true;
+      return DbCapCommon.ClientIf.TryGetAccessLevels(objsession, out accesslevels, ref strerrmsg);
     }
 
     private static string m_sidstr = "";
