@@ -40,7 +40,7 @@ namespace DbCapProfiles
         {
             foreach (Field field in objprofile.Fields)
             {
-                if (field.DataLocation == -3 || field.DataLocation == -4)
+                if (field.DataLocation == (int)DataLocation.location_user || field.DataLocation == (int)DataLocation.location_eform)
                 {
                     // Compared by reference so the selected field does not count against itself
                     // even if Field overrides equality.

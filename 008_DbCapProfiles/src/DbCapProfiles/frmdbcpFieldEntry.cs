@@ -478,7 +478,7 @@ namespace DbCapProfiles
                 isError = true;
             }            
             //not if we already read a user value
-            if ((iloc == -3) || (iloc == -4))
+            if ((iloc == (int)DataLocation.location_user) || (iloc == (int)DataLocation.location_eform))
             {
                 if (FieldUserDataAlreadyExists())
                 {
@@ -797,7 +797,7 @@ namespace DbCapProfiles
         {
             foreach (DbCapCommon.Field fld in this.m_reserved)
             {
-                if ((fld.DataLocation == -3) || (fld.DataLocation == -4))
+                if ((fld.DataLocation == (int)DataLocation.location_user) || (fld.DataLocation == (int)DataLocation.location_eform))
                 {
                     return true;
                 }

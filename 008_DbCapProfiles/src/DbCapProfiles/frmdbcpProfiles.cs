@@ -1614,7 +1614,7 @@ namespace DbCapProfiles
                     }
                 }
                 // Fields with DataLocation -3 or -4 may each appear at most once per profile.
-                if (profile.Fields[noffset].DataLocation == -3 || profile.Fields[noffset].DataLocation == -4)
+                if (profile.Fields[noffset].DataLocation == (int)DataLocation.location_user || profile.Fields[noffset].DataLocation == (int)DataLocation.location_eform)
                 {
                     if (Common.FieldUserDataAlreadyExists(profile.Fields[noffset], profile))
                     {
