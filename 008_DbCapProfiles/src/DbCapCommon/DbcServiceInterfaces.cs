@@ -120,7 +120,7 @@ namespace DbCapCommon
         private bool m_administrationaccess;
 
         [DataMemberAttribute(IsRequired = false)]
-        public bool ReadOnlyAccess { get { int icat = this.PermissionCatagory(); if (icat == 0) return true; else return false; } set { m_readonlyaccess = value; } }
+        public bool ReadOnlyAccess { get { int icat = this.PermissionCatagory(); if (icat == (int)AccessLevelCategory.alcReadOnly) return true; else return false; } set { m_readonlyaccess = value; } }
         private bool m_readonlyaccess;
 
         [DataMemberAttribute(IsRequired = false)]
@@ -416,7 +416,7 @@ namespace DbCapCommon
              && !m_viewalldbcstates
              && !m_showexporteddocuments
              )
-                return 0;
+                return (int)AccessLevelCategory.alcReadOnly;
             else if (m_acceptdocument
              && m_addlines
              && m_administrationaccess
@@ -438,8 +438,8 @@ namespace DbCapCommon
              && m_viewalldbcstates
              && m_showexporteddocuments
                 )
-                return 1;
-            else return 2;
+                return (int)AccessLevelCategory.alcFullControl;
+            else return (int)AccessLevelCategory.alcCustom;
         }
 
         /// <summary>
