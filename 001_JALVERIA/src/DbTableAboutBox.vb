@@ -17,10 +17,11 @@ Partial Public Class DbTableAboutBox
     Private Sub AboutBox_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Try
             Dim path As String
-            Dim key As RegistryKey
-            key = Registry.CurrentUser.CreateSubKey("SOFTWARE\Version One\Style\")
-            path = CStr(key.GetValue("StylePath"))
-            Dim style As String = CStr(key.GetValue("Style"))
+            Dim style As String
+            Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Version One\Style\")
+                path = CStr(key.GetValue("StylePath"))
+                style = CStr(key.GetValue("Style"))
+            End Using
             path = System.IO.Path.Combine(path, style)
             pbLogo.Image = New System.Drawing.Bitmap(System.IO.Path.Combine(path, "MasterLogo.jpg"))
             lblVersion.Text = String.Format(MessageFactory.GetString("DBTABLE_VERSION", "Version {0}"), GetType(DbTableAboutBox).Assembly.GetName.Version)
