@@ -7,7 +7,7 @@ Public Class ArchiveServerDetailsForm
     Public serverName As String
     Public serverPort As Integer
     ''' <summary>
-    ''' Holds indexes 0 to 20, so 21 entries.
+    ''' Starts with indexes 0 to 20 (21 entries) and grows when the archiver lists more.
     ''' </summary>
     Private servers(20) As ArchServer
     Dim serverCount As Integer
@@ -15,7 +15,6 @@ Public Class ArchiveServerDetailsForm
 
 #Region "Event Handlers"
     Private Sub OK_Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OKUButton.Click
-        Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.serverName = Me.nameEdit.Text
         Try
             ' On a non-numeric entry serverPort keeps its earlier value.
@@ -24,6 +23,7 @@ Public Class ArchiveServerDetailsForm
             Exit Sub
         End Try
 
+        Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cancelUButton.Click
@@ -74,6 +74,7 @@ Public Class ArchiveServerDetailsForm
                     If Not xn Is Nothing Then
                         ' The host is written before PORT is checked, so an entry without PORT
                         ' leaves it here for the next entry to overwrite.
+                        If serverCount > UBound(servers) Then ReDim Preserve servers(serverCount)
                         servers(serverCount).host = xn.InnerText.Trim
                         ' If no  port  is specified then don't extract either
                         xn = xnServer.SelectSingleNode("PORT")

@@ -312,15 +312,20 @@ Public Class DbLogViewTests
         Registry.SetValue(Server, "Port", "1")
         Dim f = Open(Admin().@SID)
         Try
-            Dim shown As String = Nothing, listed As String = Nothing
+            Dim shown As String = Nothing, listed As String = Nothing, afterBadPort As DialogResult
             OnModal(Sub(box)
                         shown = Part(Of Control)(box, "nameEdit").Text & ":" & Part(Of Control)(box, "portEdit").Text
                         listed = Part(Of UltraComboEditor)(box, "descUCE").Items(0).DisplayText
+                        ' A port that is not a number keeps the dialog open.
+                        Part(Of Control)(box, "portEdit").Text = "x"
+                        Part(Of Button)(box, "OKUButton").PerformClick()
+                        afterBadPort = box.DialogResult
                         Part(Of Control)(box, "portEdit").Text = Port
                         Part(Of Button)(box, "OKUButton").PerformClick()
                     End Sub)
             Click(f, "ChangeArchiveServerMenu")
             Assert.Equal("127.0.0.1:1", shown)
+            Assert.Equal(DialogResult.None, afterBadPort)
             Assert.Equal("DbArchive (stand-in)", listed)
             Assert.Equal("Live : 127.0.0.1(" & Port & ")", Part(Of Control)(f, "UltraStatusBar1").Text)
             Assert.Equal(Port, Registry.GetValue(Server, "Port", ""))
