@@ -305,13 +305,16 @@ Public Class DbLinkMainForm
         f.mf = Me
         If (f.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
             ' Edit link
-            myArchive.DbCSDeleteLink(Me.UltraListView1.SelectedItems(0).Index)
             If myArchive.DbCSCreateLink(f.link) < 0 Then
                 MsgBox(MessageFactory.GetString("ERR_CREATE_LINK", "Failed to create link"))
             Else
+                If myArchive.DbCSDeleteLink(Me.UltraListView1.SelectedItems(0).Index) < 0 Then
+                    MsgBox(MessageFactory.GetString("ERR_DELETE_LINK", "Failed to delete link"))
+                End If
                 Me.ReloadData()
             End If
         End If
+        f.Dispose()
     End Sub
 
     Private Sub UltraListView1_ItemSelectionChanged(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinListView.ItemSelectionChangedEventArgs) Handles UltraListView1.ItemSelectionChanged
@@ -336,6 +339,7 @@ Public Class DbLinkMainForm
                 Me.UltraListView1.SelectedItems(0).BringIntoView()
             End If
         End If
+        f.Dispose()
     End Sub
 
     Private Sub AddReverseLink()
@@ -367,6 +371,7 @@ Public Class DbLinkMainForm
                 Me.ReloadData()
             End If
         End If
+        f.Dispose()
     End Sub
 
     Private Sub DeleteLink()

@@ -157,6 +157,15 @@ Public Class DbLinkTests
         Assert.Null(Link(before).desc)
         Assert.Equal(1, Link(after).destField)
         Assert.Equal(count, lv.Items.Count)
+        ' A typed table name that the server does not hold is refused; the link stays as it was.
+        Ui.Modal(Sub() Ui.DoubleClick(lv, Row(f, after, True).Index),
+                 Sub(d)
+                     Pick(d, "DestTableCombo", "NOSUCHTABLE")
+                     Ui.Ctl(Of Button)(d, "OKUltraButton").PerformClick()
+                 End Sub,
+                 Sub(box) Ui.Answer(box, "OK"))
+        Assert.Equal(1, Link(after).destField)
+        Assert.Equal(count, A.DbCSGetLinkCount())
         f.Close()
     End Sub
 

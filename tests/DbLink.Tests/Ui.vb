@@ -53,21 +53,26 @@ Public Module Ui
         Next
     End Sub
 
-    ' Runs open, which shows a modal box, and act on the box from inside its modal loop; act closes it.
-    Public Sub Modal(open As Action, act As Action(Of Form))
+    ' Runs open, which shows modal boxes one after another, and acts on each box from inside its modal loop;
+    ' each act closes its box.
+    Public Sub Modal(open As Action, ParamArray acts As Action(Of Form)())
         Dim before = Application.OpenForms.Cast(Of Form).ToList()
-        Dim box As Form = Nothing, seen = 0, failure As Exception = Nothing
+        Dim box As Form = Nothing, seen = 0, done = 0, failure As Exception = Nothing
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso Not before.Contains(x))
                                If box Is Nothing Then Return
                                seen += 1
                                If seen < 2 Then Return
-                               t.Stop()
+                               seen = 0
+                               before.Add(box)
+                               done += 1
+                               If done = acts.Length Then t.Stop()
                                Try
-                                   act(box)
+                                   acts(done - 1)(box)
                                Catch ex As Exception
                                    failure = ex
+                                   t.Stop()
                                    box.Close()
                                End Try
                            End Sub
@@ -75,7 +80,7 @@ Public Module Ui
         open()
         t.Dispose()
         If failure IsNot Nothing Then Throw New Exception("In " & box.Text & ": " & failure.Message, failure)
-        Assert.True(seen > 1, "no box opened")
+        Assert.True(done = acts.Length, "no box opened")
     End Sub
 
     ' Presses the button of a message box.
