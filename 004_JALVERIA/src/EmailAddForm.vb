@@ -39,6 +39,7 @@ Public Class EmailAddForm
         ' Cleared before the lookup check so that an unmatched typed name leaves no fields from
         ' the previous table.
         DestFieldCombo.Items.Clear()
+        mapping.FieldName = String.Empty
         If table Is Nothing Then Exit Sub
         For i = 0 To table.columnCount - 1
             ' Fields that already have a mapping for this table are not offered again.
@@ -48,7 +49,7 @@ Public Class EmailAddForm
                 DestFieldCombo.Items.Add(table.columns(i).name)
             End If
         Next
-        DestFieldCombo.SelectedIndex = 0
+        If DestFieldCombo.Items.Count > 0 Then DestFieldCombo.SelectedIndex = 0
     End Sub
 
     Private Sub DestFieldCombo_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DestFieldCombo.ValueChanged
@@ -64,6 +65,7 @@ Public Class EmailAddForm
     Private Sub EmailCombo_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmailCombo.ValueChanged
         ' Relies on EmailCombo items being added in DefinedMappings order, so the selected index
         ' picks the matching name.
+        If EmailCombo.SelectedIndex < 0 Then Exit Sub
         mapping.EmailField = EmailEditorMainForm.DefinedMappings(EmailCombo.SelectedIndex)
     End Sub
 
