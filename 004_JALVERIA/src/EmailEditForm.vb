@@ -43,6 +43,7 @@ Public Class EmailEditForm
     Private Sub OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK.Click
         ' The saved value is the untranslated name passed to Items.Add, not the translated display
         ' text.
+        If EmailMapping.SelectedItem Is Nothing Then Exit Sub
         mapping.EmailField = CStr(EmailMapping.SelectedItem.DataValue)
         DialogResult = Windows.Forms.DialogResult.OK
         Close()
