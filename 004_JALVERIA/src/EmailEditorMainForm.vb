@@ -189,7 +189,7 @@ Public Class EmailEditorMainForm
 
         ' An empty environment name or "*Live*" becomes "Live". This name selects the
         ' configuration that mappings are read from and saved to.
-        If String.IsNullOrEmpty(envName) Or (envName.Equals("*Live*", StringComparison.InvariantCultureIgnoreCase)) Then
+        If String.IsNullOrEmpty(envName) OrElse (envName.Equals("*Live*", StringComparison.InvariantCultureIgnoreCase)) Then
             m_runningEvn = "Live"
         Else
             m_runningEvn = envName
@@ -263,10 +263,10 @@ Public Class EmailEditorMainForm
         Me.UltraListView1.Items.Clear()
         For indx = 0 To myMappings.Count - 1
             mapping = myMappings(indx)
-            ' List item keys must be unique, so the row index is appended, as in "ORDERS0" and
-            ' "ORDERS1" for two mappings on one table. Row order always matches myMappings order,
+            ' List item keys must be unique, so the row index is prefixed, as in "0:ORDERS" and
+            ' "1:ORDERS" for two mappings on one table. Row order always matches myMappings order,
             ' and edit and delete rely on that to find the mapping.
-            item = Me.UltraListView1.Items.Add(mapping.TableName & indx)
+            item = Me.UltraListView1.Items.Add(indx.ToString() & ":" & mapping.TableName)
             item.Value = mapping.TableName
             item.SubItems("Field Name").Value = mapping.FieldName
             ' The displayed text is the resource "PLUGIN_EMAIL_" plus the stored value, for
@@ -306,6 +306,7 @@ Public Class EmailEditorMainForm
             Case "About", "AboutMenu"
                 dlg = New DbEmailEditorAboutBox
                 dlg.ShowDialog()
+                dlg.Dispose()
                 dlg = Nothing
             Case "DeleteMapping"
                 DeleteMapping()
@@ -342,6 +343,14 @@ Public Class EmailEditorMainForm
                 "</Email></EmailMapping>")
         Next
         rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEvn, "DbArchive", sboutput, osize)
+        If rc = Returns.enumBufferTooSmall Then
+            sboutput = New System.Text.StringBuilder(osize)
+            rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEvn, "DbArchive", sboutput, osize)
+        End If
+        If rc <> Returns.enumOk Then
+            MessageBox.Show(MessageFactory.GetString("PE_ERR_NO_MAP"), MessageFactory.GetString("PE_TITLE"))
+            Exit Sub
+        End If
         doc.LoadXml(sboutput.ToString)
         mappingsnode = doc.SelectSingleNode("//EmailMappings")
         If mappingsnode Is Nothing Then
@@ -359,6 +368,9 @@ Public Class EmailEditorMainForm
         ' deletions reach the server.
         mappingsnode.InnerXml = xmlStr
         rc = DbLoginIf.DbCSSetEnvAppXML(m_runningEvn, "DbArchive", doc.OuterXml)
+        If rc <> Returns.enumOk Then
+            MessageBox.Show(MessageFactory.GetString("PE_ERR_SAVE_MAP", "Unable to save email mappings"), MessageFactory.GetString("PE_TITLE"))
+        End If
 
     End Sub
 
@@ -417,7 +429,7 @@ Public Class EmailEditorMainForm
 
         Dim envName As String = myArchive.DbCSGetServerEnv
 
-        If String.IsNullOrEmpty(envName) Or (envName.Equals("*Live*", StringComparison.InvariantCultureIgnoreCase)) Then
+        If String.IsNullOrEmpty(envName) OrElse (envName.Equals("*Live*", StringComparison.InvariantCultureIgnoreCase)) Then
             m_runningEvn = "Live"
         Else
             m_runningEvn = envName
