@@ -16,9 +16,11 @@ Partial Public Class DbIEAboutBox
     Private Sub AboutBox_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try
             Dim logoPath As String
-            Dim regKey As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\ElviRa\Style\")
-            logoPath = CStr(regKey.GetValue("StylePath"))
-            Dim style As String = CStr(regKey.GetValue("Style"))
+            Dim style As String
+            Using regKey As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\ElviRa\Style\")
+                logoPath = CStr(regKey.GetValue("StylePath"))
+                style = CStr(regKey.GetValue("Style"))
+            End Using
             logoPath = Path.Combine(logoPath, style)
             Me.pbLogo.Image = New Bitmap(Path.Combine(logoPath, "MasterLogo.jpg"))
             Me.lblVersion.Text = String.Format(MessageFactory.GetString("DBIE_VERSION", "Version {0}"), GetType(DbIEAboutBox).Assembly.GetName.Version)
