@@ -274,6 +274,9 @@ Public Class DbImportExportMainForm
         ' This writes "<table>.csv" on the server. The reload refreshes the CSV size and date
         ' columns and the Load button.
         retval = myArchive.DbCSExportDocumentToCSV(UltraListView1.SelectedItems(0).Value, UltraListView1.SelectedItems(0).Value & ".csv", 1)
+        If retval < 0 Then
+            MsgBox(MessageFactory.GetString("DBIE_ERR_FAIL_CSV_CREATE", "Failed to create csv file"))
+        End If
         ReloadData()
     End Sub
 
