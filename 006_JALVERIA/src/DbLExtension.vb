@@ -40,7 +40,7 @@ Public Class DbLExtension
             End If
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
 
     End Sub
