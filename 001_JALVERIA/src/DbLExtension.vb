@@ -32,7 +32,7 @@ Public Class DbLExtension
                 button.SharedProps.ToolTipText = MessageFactory.GetString("DBTABLE_TOOLTIP", "DbArchive Table Editor")
             End If
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
 

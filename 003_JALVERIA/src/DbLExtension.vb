@@ -31,7 +31,7 @@ Public Class DbLExtension
                 tl.SharedProps.ToolTipText = MessageFactory.GetString("DBLINK_TOOLTIP", "DbArchive Link Editor")
             End If
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
 

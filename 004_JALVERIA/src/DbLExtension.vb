@@ -31,7 +31,7 @@ Public Class DbLExtension
                 tl.SharedProps.ToolTipText = MessageFactory.GetString("PLUGIN_EMAIL", "DbArchive Email Mapping Editor")
             End If
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
 

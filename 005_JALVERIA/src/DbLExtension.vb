@@ -35,7 +35,7 @@ Public Class DbLExtension
                 dbPermsButton.SharedProps.ToolTipText = COA.Globalization.MessageFactory.GetString("DBPERM_TOOLTIP", "DbArchive Permissions Editor")
             End If
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
 
     End Sub
