@@ -18,6 +18,7 @@ Partial Public Class DbLogViewAboutBox
             Dim registryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\ElviRa\Style\")
             stylePath = registryKey.GetValue("StylePath")
             Dim style As String = registryKey.GetValue("Style")
+            registryKey.Close()
             ' The logo path is StylePath\Style\MasterLogo.jpg.
             stylePath = IO.Path.Combine(stylePath, style)
             Me.pbLogo.Image = New Bitmap(IO.Path.Combine(stylePath, "MasterLogo.jpg"))

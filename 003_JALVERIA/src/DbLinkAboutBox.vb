@@ -21,6 +21,7 @@ Public Class DbLinkAboutBox
             Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\ElviRa\Style\")
             path = CStr(key.GetValue("StylePath"))
             Dim style As String = CStr(key.GetValue("Style"))
+            key.Close()
             path = System.IO.Path.Combine(path, style)
             pbLogo.Image = New Bitmap(System.IO.Path.Combine(path, "MasterLogo.jpg"))
             lblVersion.Text = String.Format(MessageFactory.GetString("DBLINK_VERSION", "Version {0}"), GetType(DbLinkAboutBox).Assembly.GetName.Version)

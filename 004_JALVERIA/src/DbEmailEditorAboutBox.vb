@@ -26,6 +26,7 @@ Public Class DbEmailEditorAboutBox
             registryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Northbrook Systems\Style\")
             logoPath = CStr(registryKey.GetValue("StylePath"))
             Dim style As String = CStr(registryKey.GetValue("Style"))
+            registryKey.Close()
             ' For example, StylePath "C:\Styles" and Style "Blue" give
             ' "C:\Styles\Blue\MasterLogo.jpg".
             logoPath = System.IO.Path.Combine(logoPath, style)

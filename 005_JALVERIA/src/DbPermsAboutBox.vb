@@ -22,6 +22,7 @@ Public Class DbPermsAboutBox
             fullImagePath = styleKey.GetValue("StylePath")
 
             Dim StyleName As String = styleKey.GetValue("Style")
+            styleKey.Close()
 
             fullImagePath = Path.Combine(fullImagePath, StyleName)
             pbLogo.Image = New Bitmap(System.IO.Path.Combine(fullImagePath, "MasterLogo.jpg"))

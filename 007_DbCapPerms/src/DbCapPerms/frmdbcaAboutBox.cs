@@ -22,6 +22,7 @@ namespace DbCapPerms {
                 Microsoft.Win32.RegistryKey soft = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@"SOFTWARE\ElviRa\Style\");
                 String stylefolder = soft.GetValue("StylePath") + "";
                 String stylename = soft.GetValue("Style") + "";
+                soft.Close();
                 stylefolder = System.IO.Path.Combine(stylefolder, stylename);
                 String BranchLogoFile = ConfigurationManager.AppSettings["BranchLogo"];
 

@@ -23,6 +23,7 @@ namespace DbCapProfiles {
 				// A missing key, setting or file leaves the logo box empty.
 				Microsoft.Win32.RegistryKey soft = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@"SOFTWARE\ElviRa\Style\");
 				string p = Path.Combine(soft.GetValue("StylePath") + "", soft.GetValue("Style") + "");
+				soft.Close();
 				pbLogo.Image = new Bitmap(Path.Combine(p, ConfigurationManager.AppSettings["BranchLogo"]));
 			} catch { }
 			lblVersion.Text = string.Format(MessageFactory.GetString("DbCapProfiles_About_Version", "Version {0}"), System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString());
