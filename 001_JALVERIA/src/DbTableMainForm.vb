@@ -616,6 +616,7 @@ Public Class DbTableMainForm
             Case "AboutButton", "AboutMenu"
                 abDlg = New DbTableAboutBox
                 abDlg.ShowDialog()
+                abDlg.Dispose()
                 abDlg = Nothing
             Case "ExitMenu"
                 Me.Close()

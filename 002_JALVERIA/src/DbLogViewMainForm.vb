@@ -449,6 +449,7 @@ Public Class DbLogViewMainForm
             Case "About", "AboutButton"
                 help = New DbLogViewAboutBox()
                 help.ShowDialog()
+                help.Dispose()
                 help = Nothing
             ' The toggle state has already changed when ToolClick fires, so a rebuild reads the
             ' new state.

@@ -413,6 +413,7 @@ Public Class DbLinkMainForm
             Case "About", "AboutMenu"
                 a = New DbLinkAboutBox
                 a.ShowDialog()
+                a.Dispose()
                 a = Nothing
             Case "ChangeServer", "ChangeArchiveServerMenu"
                 ChangeArchiveServer()

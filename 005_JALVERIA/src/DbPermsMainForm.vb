@@ -711,6 +711,7 @@ Public Class DbPermsMainForm
             Case "AboutButton", "AboutMenu"
                 frm = New DbPermsAboutBox()
                 frm.ShowDialog()
+                frm.Dispose()
                 frm = Nothing
             Case "ChangeArchiveServerMenu"
                 ChangeArchiveServer()

@@ -502,6 +502,7 @@ Public Class DbImportExportMainForm
             Case "About DbImportExport"
                 aboutBox = New DbIEAboutBox()
                 aboutBox.ShowDialog()
+                aboutBox.Dispose()
                 aboutBox = Nothing
         End Select
 

@@ -648,6 +648,7 @@ namespace DbCapPerms
                 case "tbiAbout":
                     DbCapPerms.frmdbcaAboutBox about = new DbCapPerms.frmdbcaAboutBox();
                     about.ShowDialog();
+                    about.Dispose();
                     return;
             }
         }
