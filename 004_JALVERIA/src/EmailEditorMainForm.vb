@@ -18,7 +18,7 @@ Public Class EmailEditorMainForm
     Public Shared myMappings As New Generic.List(Of EmailMapping)
     Public Shared doc As New XmlDocument
     Public Shared dbloginsession As New DbLoginLib.Session
-    Public Shared m_runningEvn As String = ""
+    Public Shared m_runningEnv As String = ""
 
     ''' <summary>
     ''' Compares table and field exactly and ignores the email attribute, so each table and field
@@ -61,13 +61,13 @@ Public Class EmailEditorMainForm
             ' Read the string from the configuration file.
             '
 
-            rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEvn, "DbArchive", sboutput, osize)
+            rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEnv, "DbArchive", sboutput, osize)
             ' A return of 13 is handled as a buffer that is too small. The call is repeated once
             ' with a builder sized to osize, and any second failure falls through to the rc <> 0
             ' check below.
             If rc = Returns.enumBufferTooSmall Then
                 sboutput = New System.Text.StringBuilder(osize)
-                rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEvn, "DbArchive", sboutput, osize)
+                rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEnv, "DbArchive", sboutput, osize)
             End If
 
             If rc <> Returns.enumOk Then
@@ -121,7 +121,7 @@ Public Class EmailEditorMainForm
 
     Private Sub UpdateStatusBar()
         Me.sbMain.Panels(0).Text = String.Format("{0} : {1}({2})", _
-    m_runningEvn, _
+    m_runningEnv, _
     myArchive.GetServerName(), _
     myArchive.GetServerPort())
     End Sub
@@ -190,9 +190,9 @@ Public Class EmailEditorMainForm
         ' An empty environment name or "*Live*" becomes "Live". This name selects the
         ' configuration that mappings are read from and saved to.
         If String.IsNullOrEmpty(envName) OrElse (envName.Equals("*Live*", StringComparison.InvariantCultureIgnoreCase)) Then
-            m_runningEvn = "Live"
+            m_runningEnv = "Live"
         Else
-            m_runningEvn = envName
+            m_runningEnv = envName
         End If
 
         UpdateStatusBar()
@@ -342,10 +342,10 @@ Public Class EmailEditorMainForm
                 mp.EmailField, _
                 "</Email></EmailMapping>")
         Next
-        rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEvn, "DbArchive", sboutput, osize)
+        rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEnv, "DbArchive", sboutput, osize)
         If rc = Returns.enumBufferTooSmall Then
             sboutput = New System.Text.StringBuilder(osize)
-            rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEvn, "DbArchive", sboutput, osize)
+            rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEnv, "DbArchive", sboutput, osize)
         End If
         If rc <> Returns.enumOk Then
             MessageBox.Show(MessageFactory.GetString("PE_ERR_NO_MAP"), MessageFactory.GetString("PE_TITLE"))
@@ -367,7 +367,7 @@ Public Class EmailEditorMainForm
         ' Replacing the inner XML drops every stored mapping not in myMappings, which is how
         ' deletions reach the server.
         mappingsnode.InnerXml = xmlStr
-        rc = DbLoginIf.DbCSSetEnvAppXML(m_runningEvn, "DbArchive", doc.OuterXml)
+        rc = DbLoginIf.DbCSSetEnvAppXML(m_runningEnv, "DbArchive", doc.OuterXml)
         If rc <> Returns.enumOk Then
             MessageBox.Show(MessageFactory.GetString("PE_ERR_SAVE_MAP", "Unable to save email mappings"), MessageFactory.GetString("PE_TITLE"))
         End If
@@ -430,9 +430,9 @@ Public Class EmailEditorMainForm
         Dim envName As String = myArchive.DbCSGetServerEnv
 
         If String.IsNullOrEmpty(envName) OrElse (envName.Equals("*Live*", StringComparison.InvariantCultureIgnoreCase)) Then
-            m_runningEvn = "Live"
+            m_runningEnv = "Live"
         Else
-            m_runningEvn = envName
+            m_runningEnv = envName
         End If
 
         UpdateStatusBar()
