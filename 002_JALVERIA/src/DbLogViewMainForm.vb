@@ -433,7 +433,7 @@ Public Class DbLogViewMainForm
     End Sub
 
     Private Sub UltraToolbarsManager1_ToolClick(ByVal sender As System.Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles UltraToolbarsManager1.ToolClick
-        Dim help As DbLogViewAboutBox
+        Dim aboutBox As DbLogViewAboutBox
 
         Select Case e.Tool.Key
             ' Menu items and toolbar buttons have separate keys, so each action lists all of its
@@ -447,10 +447,10 @@ Public Class DbLogViewMainForm
             Case "Exit"
                 Me.Close()
             Case "About", "AboutButton"
-                help = New DbLogViewAboutBox()
-                help.ShowDialog()
-                help.Dispose()
-                help = Nothing
+                aboutBox = New DbLogViewAboutBox()
+                aboutBox.ShowDialog()
+                aboutBox.Dispose()
+                aboutBox = Nothing
             ' The toggle state has already changed when ToolClick fires, so a rebuild reads the
             ' new state.
             Case "Text", "NewestText", "Hide finished", "Translate Incoming Requests", "Hide standard messages"

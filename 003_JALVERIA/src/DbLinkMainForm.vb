@@ -393,7 +393,7 @@ Public Class DbLinkMainForm
     End Sub
 
     Private Sub UltraToolbarsManager1_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles UltraToolbarsManager1.ToolClick
-        Dim a As DbLinkAboutBox
+        Dim aboutBox As DbLinkAboutBox
 
         Select Case e.Tool.Key
             Case "Edit link"
@@ -411,10 +411,10 @@ Public Class DbLinkMainForm
             Case "Exit"
                 Me.Close()
             Case "About", "AboutMenu"
-                a = New DbLinkAboutBox
-                a.ShowDialog()
-                a.Dispose()
-                a = Nothing
+                aboutBox = New DbLinkAboutBox
+                aboutBox.ShowDialog()
+                aboutBox.Dispose()
+                aboutBox = Nothing
             Case "ChangeServer", "ChangeArchiveServerMenu"
                 ChangeArchiveServer()
         End Select
