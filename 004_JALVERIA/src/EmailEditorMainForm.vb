@@ -39,6 +39,32 @@ Public Class EmailEditorMainForm
 
 
     Public Shared dirty As Boolean
+
+    ''' <summary>
+    ''' Reads DbArchive's configuration XML of the running environment. On a failure the user is
+    ''' told and Nothing is returned.
+    ''' </summary>
+    Private Function ReadConfiguration() As String
+        Dim sboutput As New Text.StringBuilder(32000)
+        Dim osize As Integer = sboutput.Capacity
+        Dim rc As Integer
+
+        rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEnv, "DbArchive", sboutput, osize)
+        ' A return of 13 is handled as a buffer that is too small. The call is repeated once
+        ' with a builder sized to osize, and any second failure falls through to the rc <> 0
+        ' check below.
+        If rc = Returns.enumBufferTooSmall Then
+            sboutput = New System.Text.StringBuilder(osize)
+            rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEnv, "DbArchive", sboutput, osize)
+        End If
+
+        If rc <> Returns.enumOk Then
+            MessageBox.Show(MessageFactory.GetString("PE_ERR_NO_MAP"), MessageFactory.GetString("PE_TITLE"))
+            Return Nothing
+        End If
+        Return sboutput.ToString()
+    End Function
+
     Private Sub ReadEmailMappings()
 
         Try
@@ -48,10 +74,8 @@ Public Class EmailEditorMainForm
             Dim mField, mTable, mEmail As XmlNode
 
             Dim CfgDoc As New XmlDocument
-            Dim sboutput As New Text.StringBuilder(32000)
-            Dim osize As Integer = sboutput.Capacity
+            Dim configuration As String
             Dim mapping As EmailMapping
-            Dim rc As Integer
 
             ' The list is cleared first, so any early exit below leaves it empty. Unsaved edits
             ' are dropped on every reload.
@@ -61,21 +85,10 @@ Public Class EmailEditorMainForm
             ' Read the string from the configuration file.
             '
 
-            rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEnv, "DbArchive", sboutput, osize)
-            ' A return of 13 is handled as a buffer that is too small. The call is repeated once
-            ' with a builder sized to osize, and any second failure falls through to the rc <> 0
-            ' check below.
-            If rc = Returns.enumBufferTooSmall Then
-                sboutput = New System.Text.StringBuilder(osize)
-                rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEnv, "DbArchive", sboutput, osize)
-            End If
+            configuration = ReadConfiguration()
+            If configuration Is Nothing Then Exit Sub
 
-            If rc <> Returns.enumOk Then
-                MessageBox.Show(MessageFactory.GetString("PE_ERR_NO_MAP"), MessageFactory.GetString("PE_TITLE"))
-                Exit Sub
-            End If
-
-            CfgDoc.LoadXml(sboutput.ToString())
+            CfgDoc.LoadXml(configuration)
             dirty = True
 
             root = CfgDoc.SelectSingleNode("//EmailMappings")
@@ -329,8 +342,7 @@ Public Class EmailEditorMainForm
     Private Sub SaveChanges()
 
         Dim xmlStr As String = String.Empty
-        Dim sboutput As New Text.StringBuilder(32000)
-        Dim osize As Integer = sboutput.Capacity
+        Dim configuration As String
         Dim root As New XmlDocument
         Dim rc As Integer
         Dim mappingsnode As XmlNode
@@ -342,16 +354,9 @@ Public Class EmailEditorMainForm
                 mp.EmailField, _
                 "</Email></EmailMapping>")
         Next
-        rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEnv, "DbArchive", sboutput, osize)
-        If rc = Returns.enumBufferTooSmall Then
-            sboutput = New System.Text.StringBuilder(osize)
-            rc = DbLoginIf.DbCSGetEnvAppXML(m_runningEnv, "DbArchive", sboutput, osize)
-        End If
-        If rc <> Returns.enumOk Then
-            MessageBox.Show(MessageFactory.GetString("PE_ERR_NO_MAP"), MessageFactory.GetString("PE_TITLE"))
-            Exit Sub
-        End If
-        doc.LoadXml(sboutput.ToString)
+        configuration = ReadConfiguration()
+        If configuration Is Nothing Then Exit Sub
+        doc.LoadXml(configuration)
         mappingsnode = doc.SelectSingleNode("//EmailMappings")
         If mappingsnode Is Nothing Then
             Dim cfg As XmlNode = doc.SelectSingleNode("//CONFIGURATION")
