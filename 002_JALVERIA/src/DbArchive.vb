@@ -807,7 +807,7 @@ Public Class DbArchive
     Public Function DbCSStartRequest(msgId As Integer, msgLen As Integer) As Integer
         ServerConnect(True)
 
-        If Not curCon.Connected Then
+        If curCon Is Nothing OrElse Not curCon.Connected Then
             Return -1
         End If
         If DbCSSendInt(CInt(connectionUID)) Then
@@ -1019,7 +1019,7 @@ retry:
 
         DbCSSendData(ms)
 
-        System.Text.Encoding.UTF8.GetBytes(password).CopyTo(buf, 0)
+        Array.Copy(System.Text.Encoding.UTF8.GetBytes(password), buf, Math.Min(System.Text.Encoding.UTF8.GetByteCount(password), 20))
         CommsEncryptBuffer(buf, 20, 40007)
 
         ms = New MemoryStream(20)
@@ -1116,6 +1116,7 @@ retry:
         If (msgID = DbCS_ACKNOWLEDGE) Then
             Return 0
         End If
+        DbCSCloseSocket()
         Return -100
     End Function
 
@@ -2098,7 +2099,7 @@ retry:
         xw.WriteEndDocument()
         xw.Close()
 
-        Return Nothing
+        Return True
     End Function
 
     Private Function ImportColumnFromXML(ByRef fh As XmlTextReader, ByRef col As colFormatStruct) As Boolean
@@ -2225,7 +2226,7 @@ retry:
                 If xr.NodeType = XmlNodeType.Element Then
                     If xr.Name = "USER_TABLE_COUNT" Then userTC = xr.ReadElementContentAsInt
                     If xr.Name = "TABLE" Then
-                        ImportUserTableFromXML(xr)
+                        If Not ImportUserTableFromXML(xr) Then userTC = -1
                     End If
                 End If
                 If xr.NodeType = XmlNodeType.EndElement Then
@@ -2934,7 +2935,7 @@ ReadError:
     End Function
 
     Public Function SimpleAddDocument(tagFileName As String, BLOBFileName As String, ByRef failReason As String) As Integer
-        If failReason Is Nothing Then Return -1
+        If failReason Is Nothing Then failReason = ""
         If String.IsNullOrEmpty(tagFileName) Then
             failReason = "No tag file specified"
             Return -1

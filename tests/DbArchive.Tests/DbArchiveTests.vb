@@ -41,6 +41,7 @@ Public Class DbArchiveTests
         Dim u = SettingsUser("0")
         Dim failReason As Integer = -1
         Assert.Equal(0, a.DbCSLogon(u.@NAME, u.@PASSWORD & "x", failReason))
+        Assert.Equal(0, a.DbCSLogon(u.@NAME, New String("p"c, 30), failReason))
         Assert.False(a.IsLoggedOn())
         Assert.NotEqual(0, a.DbCSLogon(u.@NAME, u.@PASSWORD, failReason))
         Assert.Equal(0, failReason)
@@ -107,6 +108,32 @@ Public Class DbArchiveTests
         Assert.Equal(0, b.UpdateAccessLevels())
         a.DbCSLogoff()
         b.DbCSLogoff()
+    End Sub
+
+    <Fact>
+    Public Sub Failures_NoServerGivesMinusOne_AnUnsetReasonIsGiven()
+        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        free.Start()
+        Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
+        free.Stop()
+        Dim a As New DbArchive
+        Assert.Null(a.DbCSConnect("localhost", port))
+        Assert.Equal(-1, a.DbCSIsDocumentEmpty("CUSTOMER"))
+        Dim reason As String = Nothing
+        Assert.Equal(-1, a.SimpleAddDocument("", "page.tif", reason))
+        Assert.Equal("No tag file specified", reason)
+    End Sub
+
+    <Fact>
+    Public Sub UserTablesXml_TheExportSucceeds_ATableThatCannotBeMadeFailsTheImport()
+        Dim a = Admin()
+        Assert.Equal(0, a.GetDocumentCache())
+        Dim file = Path.GetTempFileName()
+        Assert.True(a.ExportUserTablesToXML(file))
+        IO.File.WriteAllText(file, "<DBARCHIVE><VERSION>1</VERSION><USER_TABLE_COUNT>1</USER_TABLE_COUNT><TABLE><NAME>9th</NAME><COLUMN_COUNT>0</COLUMN_COUNT></TABLE></DBARCHIVE>")
+        Assert.Equal(-1, a.ImportUserTablesFromXML(file))
+        IO.File.Delete(file)
+        a.DbCSLogoff()
     End Sub
 
     <Fact>
