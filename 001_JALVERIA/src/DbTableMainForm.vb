@@ -199,15 +199,15 @@ Public Class DbTableMainForm
 
         myArchive.DbCSUnlockArchive()
 
-        UpdateDisplay()
+        ReloadTables()
 
         Try
-            ' Items(newName) throws if the key is not in the list. That is caught so a failed
-            ' activation is silent.
+            ' Items(newName) throws if the key is not in the list, that is when the table was not
+            ' created.
             UltraListView1.Items(newName).Activate()
 
         Catch ex As Exception
-
+            MsgBox(String.Format(MessageFactory.GetString("DBTABLE_ERR_CANNOT_FIND_DEST", "Cannot find new table {0}"), newName))
         End Try
 
 
@@ -247,7 +247,7 @@ Public Class DbTableMainForm
                     ' flags &H30100 (196864) gives 196864 / 65536 = 3, then 3 And &HFF = 3, so
                     ' tables(3) is the parent. An index of 0 is treated as no parent.
                     Dim parent As UInt32 = myArchive.tables(i).flags
-                    parent = CUInt(parent / 65536)
+                    parent = CUInt(parent \ 65536)
                     parent = CUInt(parent And &HFF)
                     If parent > 0 And myArchive.tables(parent).name.Equals(tFound.name) Then
                         MsgBox(MessageFactory.GetString("DBTABLE_ERR_PARENT_WITH_CHILD", "Document is a parent with existing children. Child documents must be deleted first."))
@@ -339,7 +339,7 @@ Public Class DbTableMainForm
                 If (myArchive.tables(i).flags And DBA_DF.CHILD) > 0 Then
                     ' This decodes the parent index the same way as in DeleteSelectedTable: bits
                     ' 16 to 23 of flags, used directly as an index into myArchive.tables.
-                    Dim parent = (((CLng((myArchive.tables(i).flags) / 65536)) And &HFF))
+                    Dim parent = (((CLng((myArchive.tables(i).flags) \ 65536)) And &HFF))
                     itm.SubItems("PC").Value = String.Format(MessageFactory.GetString("DBTABLE_CHILDOF", "Child of {0}"), myArchive.tables(parent).name)
                     foundPC = True
                 Else

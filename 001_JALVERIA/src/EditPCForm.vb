@@ -40,7 +40,7 @@ Public Class EditPCForm
     ''' 196864 gives 3.
     ''' </summary>
     Private Function GetParentPos(ByVal flags As Integer) As Integer
-        flags = flags / 65536
+        flags = flags \ 65536
         Return flags And 255
     End Function
 
@@ -93,7 +93,7 @@ Public Class EditPCForm
         ' If the form is opened on a child table, it switches to that child's parent. Position 0
         ' and positions past the table list are refused.
         If pTable.flags And DBA_DF.CHILD Then
-            pTablePos = (pTable.flags / 65536) And 255
+            pTablePos = (pTable.flags \ 65536) And 255
             If pTablePos < 1 Or pTablePos >= myArchive.tableCount Then
                 MsgBox(MessageFactory.GetString("DBTABLE_INVALID_C_PARENT", "Table has an invalid parent") & Environment.NewLine & initialTable)
                 Me.Close()

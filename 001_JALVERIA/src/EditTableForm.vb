@@ -229,13 +229,12 @@ Public Class EditTableForm
                     ugTable.PerformAction(UltraWinGrid.UltraGridAction.EnterEditMode)
                     Return False
                 End If
-                ' This branch shows the message and focuses the cell but does not return, so the
-                ' remaining checks still run.
                 If Len(s) > 127 Then
                     t = MessageFactory.GetString("EDIT_TABLE_FORM_ERR_NAME_TOO_LONG", "{0} is too long for a field name. Maximum length is 127")
                     MsgBox(String.Format(t, s))
                     ugTable.Rows(i).Cells("Name").Activate()
                     ugTable.PerformAction(UltraWinGrid.UltraGridAction.EnterEditMode)
+                    Return False
                 End If
             End If
         Next
@@ -292,7 +291,7 @@ Public Class EditTableForm
         ugTable.DisplayLayout.Bands(0).Columns("ChildID").Hidden = _
             ((curDoc.flags And DBA_DF.PARENT) = 0)
 
-        ' Clears first so repeated rebuilds, for example after SetDocOptions, do not append.
+        ' Clears first so a repeated rebuild does not append.
         UltraDataSource1.Rows.Clear()
 
         For i = 0 To curDoc.columnCount - 1
@@ -629,9 +628,8 @@ Public Class EditTableForm
     End Sub
 
     Private Function GetParentPos(ByVal flags As Integer) As Integer
-        ' Keeps bits 16-23 of the table flags. Example: flags &H30100 / 65536 = 3.0039, CInt gives
-        ' 3, And &HFF gives 3.
-        flags = CInt(flags / 2 ^ 16)
+        ' Keeps bits 16-23 of the table flags. Example: flags &H30100 \ 65536 = 3, And &HFF gives 3.
+        flags = CInt(flags \ 2 ^ 16)
         GetParentPos = flags And &HFFS
     End Function
 
@@ -680,7 +678,8 @@ Public Class EditTableForm
             End If
 
             dirty = True
-            UpdateGridFromCurDoc()
+            ' The grid keeps its unsaved rows; only the ChildID column follows the parent flag.
+            ugTable.DisplayLayout.Bands(0).Columns("ChildID").Hidden = ((curDoc.flags And DBA_DF.PARENT) = 0)
         End If
     End Sub
 
@@ -756,6 +755,8 @@ Public Class EditTableForm
                 Exit Sub
             ElseIf r = MsgBoxResult.Yes Then
                 UpdateDocument()
+                ' A save that fails its checks or is refused keeps the form open.
+                e.Cancel = dirty
             End If
         End If
     End Sub

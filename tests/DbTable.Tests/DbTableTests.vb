@@ -212,6 +212,22 @@ Public Class DbTableTests
             Assert.DoesNotContain(name, Shown(f))
             Click(f, "ReloadButton")
             Assert.Contains(name, Shown(f))
+            ' The parent's position is the whole part of flags / 65536, whatever the low flags hold.
+            Dim a = Server()
+            a.DbCSLogoff()
+            Dim customer = CUInt(Enumerable.Range(0, a.tableCount).First(Function(i) a.tables(i).name = "CUSTOMER"))
+            Extend(name, &H8100UI Or customer << 16, Sub(c) c.name = "Extra")
+            Click(f, "ReloadButton")
+            Assert.Equal("Child of CUSTOMER", list.Items(name).SubItems("PC").Value)
+            Dim pc As New List(Of String)
+            Pick(f, name)
+            OnModal(Sub(e)
+                        pc.Add(e.Text)
+                        pc.AddRange(e.Controls.Find("lvChildren", True).OfType(Of UltraListView)().SelectMany(Function(l) l.Items.Select(Function(i) i.Key)))
+                        e.Close()
+                    End Sub)
+            Click(f, "PCButton")
+            Assert.Equal({"Edit Parent/Child for Parent CUSTOMER", "INVOICE", name}, pc)
             Drop(name)
             GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.F5)})
             Assert.DoesNotContain(name, Shown(f))
@@ -224,7 +240,7 @@ Public Class DbTableTests
     <Fact>
     Public Sub Job2_AddTable_ABadOrTakenNameIsRefusedWithItsMessage()
         Dim f = Open()
-        Dim name = Unique("ADD")
+        Dim name = Unique("ADD"), later = Unique("LATE")
         Dim said As New List(Of String)
         Try
             For Each typed In {"9" & name, "customer", name}
@@ -240,9 +256,14 @@ Public Class DbTableTests
             Assert.Contains(name, Shown(f))
             Assert.DoesNotContain("9" & name, Shown(f))
             Assert.Equal({"ARCH_USER", "ARCH_DATE", "BLOB"}, Table(name).columns.Select(Function(c) c.name))
+            ' Made by another user after the list was read, the table is listed once Add is refused.
+            MakeTable(later)
+            OnModal(Sub(box) Answer(box, later))
+            Click(f, "AddButton")
+            Assert.Contains(later, Shown(f))
         Finally
             f.Close()
-            Drop(name)
+            Drop(name, later)
         End Try
     End Sub
 
@@ -305,11 +326,6 @@ Public Class DbTableTests
                         Dim grid = Part(Of UltraGrid)(e, "ugTable")
                         Click(e, "SetAdvancedButton")
                         advanced = Not grid.DisplayLayout.Bands(0).Columns("Use Min Max").Hidden
-                        OnModal(Sub(d)
-                                    Part(Of CheckBox)(d, "AuditAddCB").Checked = True
-                                    Part(Of Button)(d, "OKUltraButton").PerformClick()
-                                End Sub, e)
-                        Click(e, "DocOptionsButton")
                         OnModal(Sub(box) Answer(box, "Stock items"), e)
                         Click(e, "SetDisplayNameButton")
                         For Each field In {"Qty", "Note", "Gone"}
@@ -331,6 +347,12 @@ Public Class DbTableTests
                         Choose(grid, 2)
                         Reply(said, "OK", e)
                         Click(e, "DeleteFieldButton")
+                        ' The options, confirmed before saving, keep the unsaved fields.
+                        OnModal(Sub(d)
+                                    Part(Of CheckBox)(d, "AuditAddCB").Checked = True
+                                    Part(Of Button)(d, "OKUltraButton").PerformClick()
+                                End Sub, e)
+                        Click(e, "DocOptionsButton")
                         Click(e, "SaveButton")
                         e.Close()
                     End Sub)
@@ -386,14 +408,22 @@ Public Class DbTableTests
             Pick(f, name)
             OnModal(Sub(e)
                         Click(e, "AddFieldButton")
-                        Reply(said, "Cancel", e)
+                        OnModal(Sub(box)
+                                    Reply(said, "OK", e)
+                                    said.Add(Text(box))
+                                    All(box).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()
+                                End Sub, e)
                         e.Close()
                         stays = e.Visible
+                        Reply(said, "Cancel", e)
+                        e.Close()
+                        stays = stays And e.Visible
                         Reply(said, "No", e)
                         e.Close()
                     End Sub)
             Click(f, "EditButton")
             Assert.Equal({"Table is a system table - editing not allowed", "Table not empty - editing not allowed",
+                          "You have unsaved changes. Save changes before closing?", "Row 4 has no name",
                           "You have unsaved changes. Save changes before closing?", "You have unsaved changes. Save changes before closing?"}, said)
             Assert.Equal({False, False}, editable)
             Assert.True(stays)
@@ -433,6 +463,9 @@ Public Class DbTableTests
                         Click(e, "SaveButton")
                         row.Cells("Field Type").Value = 9
                         Click(e, "SaveButton")
+                        row.Cells("Name").Value = "R" & New String("e"c, 127)
+                        Reply(said, "OK", e)
+                        Click(e, "SaveButton")
                         e.Close()
                     End Sub)
             Click(f, "EditButton")
@@ -440,7 +473,8 @@ Public Class DbTableTests
                           "1st is not a valid field name" & vbCrLf & "Field names should begin A-Z or a-z, and then use the following A-Z, a-z, 0-9 or _",
                           "Duplicate name detected" & vbCrLf & "ARCH_USER",
                           "No field has been marked as the child identifier, but table is marked as a parent",
-                          "Only string fields of 127 or less can be the child identifer field"}, said)
+                          "Only string fields of 127 or less can be the child identifer field",
+                          "R" & New String("e"c, 127) & " is too long for a field name. Maximum length is 127"}, said)
             Dim t = Table(name)
             Assert.Equal(128UI, t.flags)
             Assert.Equal({"Ref", "256"}, {t.columns(3).name, CStr(t.columns(3).flags)})
