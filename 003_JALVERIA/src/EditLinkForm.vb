@@ -83,8 +83,8 @@ Public Class EditLinkForm
             SrcFieldCombo.SelectedIndex = link.srcField
             DestTableCombo.Text = link.destDoc
             DestFieldCombo.SelectedIndex = link.destField
-        Else
-            ' This fills both field lists and requires at least one listed table.
+        ElseIf SrcTableCombo.Items.Count > 0 Then
+            ' This fills both field lists.
             SrcTableCombo.SelectedIndex = 0
             DestTableCombo.SelectedIndex = 0
         End If

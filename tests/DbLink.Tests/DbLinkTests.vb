@@ -118,6 +118,16 @@ Public Class DbLinkTests
         Dim l = Link(added)
         Assert.Equal({Src, "1", Dst, "0"}, {l.srcDoc, CStr(l.srcField), l.destDoc, CStr(l.destField)})
         Assert.Equal(added, Ui.Ctl(Of UltraListView)(f, "UltraListView1").SelectedItems(0).Text)
+        ' An archive without tables still opens the dialog, with no table to pick.
+        Dim arch = CType(GetType(DbLinkMainForm).GetField("myArchive", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DbArchive)
+        Dim count = arch.tableCount
+        arch.tableCount = 0
+        Ui.Modal(Sub() Ui.Click(f, "Add new link"),
+                 Sub(d)
+                     Assert.Equal(0, Ui.Ctl(Of UltraComboEditor)(d, "SrcTableCombo").Items.Count)
+                     Ui.Ctl(Of Button)(d, "CancelUltraButton").PerformClick()
+                 End Sub)
+        arch.tableCount = count
         f.Close()
     End Sub
 
