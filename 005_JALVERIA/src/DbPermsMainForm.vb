@@ -317,8 +317,8 @@ Public Class DbPermsMainForm
             Dim result As MsgBoxResult
             result = MsgBox(COA.Globalization.MessageFactory.GetString("ERR_UNSAVED_CHANGES", "You have unsaved changes. Save changes before closing?"), MsgBoxStyle.YesNoCancel)
             If result = MsgBoxResult.Cancel Then
-                ' Cancel keeps the form open with the cache untouched. Yes saves, and a save error
-                ' still lets the close go on. No discards the changes.
+                ' Cancel keeps the form open with the cache untouched. Yes saves, and a failed save
+                ' keeps the form open too. No discards the changes.
                 e.Cancel = True
                 Return
             ElseIf result = MsgBoxResult.Yes Then
@@ -326,7 +326,12 @@ Public Class DbPermsMainForm
                     SaveToServer()
                 Catch ex As Exception
                     'In this case the exception was caused because the server could not be conntacted
+                    MsgBox(String.Format(COA.Globalization.MessageFactory.GetString("ERR_FAILED_UPDATE_AL", "Failed to update access levels - {0}"), ex.Message))
                 End Try
+                If dirty Then
+                    e.Cancel = True
+                    Return
+                End If
             End If
         End If
 
@@ -513,12 +518,12 @@ Public Class DbPermsMainForm
         DbLExtension.GetAllowedParamValues("", "", "", "ClearAccessLevel")
 
         updateResult = myArchive.UpdateAccessLevels()
-        ' A negative result is shown to the user as the numeric code.
+        ' A negative result is shown to the user as the numeric code, and the changes stay unsaved.
         If (updateResult < 0) Then
             MsgBox(String.Format(COA.Globalization.MessageFactory.GetString("ERR_FAILED_UPDATE_AL", "Failed to update access levels - {0}"), updateResult))
         End If
 
-        dirty = False
+        dirty = (updateResult < 0)
 
         Me.UpdateToolBar()
 
@@ -714,6 +719,7 @@ Public Class DbPermsMainForm
                 frm.Dispose()
                 frm = Nothing
             Case "ChangeArchiveServerMenu"
+                If dirty AndAlso MsgBox(COA.Globalization.MessageFactory.GetString("ERR_UNSAVED_RELOAD", "You have unsaved changes. Do you wish to continue?"), MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = MsgBoxResult.No Then Exit Select
                 ChangeArchiveServer()
         End Select
         ' This runs after every tool so the enabled states follow the selection and dirty.

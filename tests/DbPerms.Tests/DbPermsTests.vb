@@ -143,7 +143,24 @@ Public Class DbPermsTests
         Assert.Equal("Full", Cell(f, "Customers", name).Value)
         Assert.False(Tool(f, "SaveButton").Enabled)
         Assert.All(asked, Sub(m) Assert.Contains("unsaved changes", m))
-        Close(f)
+
+        ' With the server gone, a save fails and keeps the changes, and closing with Yes keeps the form open.
+        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        free.Start()
+        GetType(DbArchive).GetField("serverPort", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Member(f, "myArchive"), CType(free.LocalEndpoint, Net.IPEndPoint).Port)
+        free.Stop()
+        SelectCell(f, "Customers", name)
+        Click(f, "NoPermButton")
+        Dim failed As New List(Of String)
+        Using New Boxes(Button("OK", failed))
+            Click(f, "SaveButton")
+        End Using
+        Assert.True(Tool(f, "SaveButton").Enabled)
+        Close(f, Button("Yes"), Button("OK", failed))
+        Assert.False(f.IsDisposed)
+        Assert.Equal({"Failed to update access levels - -1", "Failed to update access levels - -1"}, failed)
+        Close(f, Button("No"))
+        Assert.True(f.IsDisposed)
         Drop(name)
     End Sub
 
@@ -257,7 +274,16 @@ Public Class DbPermsTests
         Dim name = MakeLevel(0)
         Dim port = Environment.GetEnvironmentVariable("DBARCHIVE_PORT")
         Dim f = Open()
-        Using New Boxes(Sub(d)
+        ' Unsaved changes are asked about first; No keeps them and the server.
+        SelectCell(f, "Customers", name)
+        Click(f, "FullPermButton")
+        Dim kept As New List(Of String)
+        Using New Boxes(Button("No", kept))
+            Click(f, "ChangeArchiveServerMenu")
+        End Using
+        Assert.Equal("Full", Cell(f, "Customers", name).Value)
+        Assert.Contains("unsaved changes", kept.Single())
+        Using New Boxes(Button("Yes"), Sub(d)
                             Find(Of TextBox)(d, "nameEdit").Text = "127.0.0.1"
                             Find(Of TextBox)(d, "portEdit").Text = port
                             ClickButton(d, "OK")
