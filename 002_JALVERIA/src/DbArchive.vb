@@ -1186,6 +1186,7 @@ retry:
         End If
 
         If msgID <> DbCS_ACKNOWLEDGE Then
+            DbCSCloseSocket()
             Return 3
         End If
         Dim len As Integer
@@ -2552,7 +2553,10 @@ ReadError:
         If (DbCSReceiveMessage(msgID, msgLen) < 0) Then
             Return res
         End If
-        If msgID <> DbCS_ACKNOWLEDGE Then Return res
+        If msgID <> DbCS_ACKNOWLEDGE Then
+            DbCSCloseSocket()
+            Return res
+        End If
 
         For i = 1 To msgLen
             Dim resStr As String
