@@ -20,7 +20,7 @@ Public Class EmailAddForm
         Next
         ' Setting the index raises ValueChanged, which fills the field list and sets
         ' mapping.TableName, so mapping must already be assigned by the caller.
-        SrcTableCombo.SelectedIndex = 0
+        If SrcTableCombo.Items.Count > 0 Then SrcTableCombo.SelectedIndex = 0
 
         For Each mapname In EmailEditorMainForm.DefinedMappings
             item = EmailCombo.Items.Add(mapname)

@@ -99,6 +99,15 @@ Public Class DbEmailEditorTests
                  End Sub)
         Assert.Contains(T & "/Free/PLUGIN_EMAIL_SUBJECT", Shown(f))
         Assert.DoesNotContain(T & "/Free/SUBJECT", Stored())
+        ' An archive without tables still opens the dialog, with no table to pick.
+        Dim count = EmailEditorMainForm.myArchive.tableCount
+        EmailEditorMainForm.myArchive.tableCount = 0
+        Ui.Modal(Sub() Ui.Click(f, "Add new mapping"),
+                 Sub(d)
+                     Assert.Equal(0, Ui.Ctl(Of UltraComboEditor)(d, "SrcTableCombo").Items.Count)
+                     Ui.Ctl(Of Button)(d, "CancelUltraButton").PerformClick()
+                 End Sub)
+        EmailEditorMainForm.myArchive.tableCount = count
         f.Close()
     End Sub
 
