@@ -1019,7 +1019,8 @@ retry:
 
         DbCSSendData(ms)
 
-        Array.Copy(System.Text.Encoding.UTF8.GetBytes(password), buf, Math.Min(System.Text.Encoding.UTF8.GetByteCount(password), 20))
+        Dim passwordBytes() As Byte = System.Text.Encoding.UTF8.GetBytes(password)
+        Array.Copy(passwordBytes, buf, Math.Min(passwordBytes.Length, 20))
         CommsEncryptBuffer(buf, 20, 40007)
 
         ms = New MemoryStream(20)
